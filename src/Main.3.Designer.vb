@@ -1,0 +1,53 @@
+Partial Class Main
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents LabelHFieldValueZ As System.Windows.Forms.Label
+    Friend WithEvents LabelHFieldValueY As System.Windows.Forms.Label
+    Friend WithEvents LabelHFieldValueX As System.Windows.Forms.Label
+    Friend WithEvents LabelEFieldValueZ As System.Windows.Forms.Label
+    Friend WithEvents LabelEFieldValueY As System.Windows.Forms.Label
+    Friend WithEvents LabelEFieldValueX As System.Windows.Forms.Label
+    Friend WithEvents LabelUnit2Alarm As System.Windows.Forms.Label
+    Friend WithEvents A_LEVEL2 As System.Windows.Forms.TextBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents A_TEMP_MAX As System.Windows.Forms.TextBox
+    Friend WithEvents A_TEMP_MIN As System.Windows.Forms.TextBox
+    Friend WithEvents CheckBoxTemperatureAlarm As System.Windows.Forms.CheckBox
+    Friend WithEvents IP_PORT As System.Windows.Forms.TextBox
+    Friend WithEvents LabelServerPort As System.Windows.Forms.Label
+    Friend WithEvents T_MEMORY As System.Windows.Forms.ComboBox
+    Friend WithEvents T_WINDOWS As System.Windows.Forms.ComboBox
+    Friend WithEvents T_DOWNLOAD As System.Windows.Forms.ComboBox
+    Friend WithEvents CheckBoxMapEM As System.Windows.Forms.CheckBox
+    Friend WithEvents LabelDataLogIntervalMapem As System.Windows.Forms.Label
+    Friend WithEvents LabelWindowsAveragingMapem As System.Windows.Forms.Label
+    Friend WithEvents ButtonGPSPosition As System.Windows.Forms.Button
+    Friend WithEvents LabelVBattery As System.Windows.Forms.Label
+    Friend WithEvents LanguageToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripComboBox1 As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents LowFrequencyLimitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NoneToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GeneralToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WorkersToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PortToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CheckBoxComaSeparator As System.Windows.Forms.CheckBox
+    Friend WithEvents LabelDoorRelayStateValue As System.Windows.Forms.Label
+    Friend WithEvents LabelDoorRelayState As System.Windows.Forms.Label
+    Friend WithEvents GroupBoxLightAndSound As System.Windows.Forms.GroupBox
+    Friend WithEvents L_SOUND As System.Windows.Forms.CheckBox
+    Friend WithEvents L_LIGHT_S_PERIOD As System.Windows.Forms.TextBox
+    Friend WithEvents L_LIGHT_L As System.Windows.Forms.CheckBox
+    Friend WithEvents L_LIGHT_S As System.Windows.Forms.CheckBox
+    Friend WithEvents L_SOUND_TOFF As System.Windows.Forms.TextBox
+    Friend WithEvents L_LIGHT_L_TOFF As System.Windows.Forms.TextBox
+    Friend WithEvents L_SOUND_TON As System.Windows.Forms.TextBox
+    Friend WithEvents L_LIGHT_L_TON As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents A_LEVEL_WINDOW As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+End Class
