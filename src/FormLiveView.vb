@@ -30,7 +30,7 @@ Public Class FormLiveView
     Private Sub chartInit()
         Me.Chart1.Series.Clear()
         chartAddSerieTemporal("Instant RMS field")
-        If Main._monitEM.workingMode = monitEmWorkingMode.greenToMax Then
+        If Main._monitEM.workingMode = monitEM.mode.Normal Then
             ' WindowAverageSize must be set before the form loads, or the legend text starts with
             ' no description.
             chartAddSerieTemporal(_WindowAverageSizeDescription & " average")

@@ -23,7 +23,7 @@ Public Class GPSPosition
             If MsgBox("Are you sure?", MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
                 ' Example: lat 46.5, lon -6.25, height 412.37 sends
                 ' "WRITE_LOG+GPS,46.5000000,-6.2500000,412.4".
-                If Main._monitEM.writeCommand("WRITE_LOG+GPS," & MyGpsPosition.lat.ToString("0.0000000") & "," & MyGpsPosition.lon.ToString("0.0000000") & "," & MyGpsPosition.als.ToString("0.0"), 1000, "", False, "", True) = responseValue.OK Then
+                If Main._monitEM.writeCommand("WRITE_LOG+GPS," & MyGpsPosition.lat.ToString("0.0000000") & "," & MyGpsPosition.lon.ToString("0.0000000") & "," & MyGpsPosition.als.ToString("0.0"), 1000, "", False, "", True) = monitEM.responseValue.OK Then
                     MsgBox("GPS position has been saved to the MoniteM", MsgBoxStyle.Information)
                     ButtonExit_Click(Nothing, Nothing)
                 Else
@@ -54,7 +54,7 @@ Public Class GPSPosition
         Main._monitEM.stopMapem = False
         ' Drops buffered input so that parsing starts from fresh sentences.
         Main._monitEM.port.ReadExisting()
-        Main._monitEM.workingMode = mode.Mapem
+        Main._monitEM.workingMode = monitEM.mode.Mapem
         TextBoxMapem.Text = "MapEM mode launch" & Environment.NewLine
         ' Ends only on a read failure, or when stopMapem is set and another GGA line then arrives.
         While True
@@ -115,7 +115,7 @@ Public Class GPSPosition
             End If
         End While
         ' Puts the device back in Setup mode however the loop ended.
-        Main._monitEM.workingMode = mode.Setup
+        Main._monitEM.workingMode = monitEM.mode.Setup
     End Sub
 
     Private Sub ButtonExit_Click(sender As Object, e As EventArgs) Handles ButtonExit.Click

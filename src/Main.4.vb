@@ -1,6 +1,5 @@
 Imports System.Threading
 Imports System.Windows.Forms.DataVisualization.Charting
-Imports monitEM.communicatorClient
 Imports System.Globalization
 
 Partial Public Class Main
@@ -37,7 +36,7 @@ Partial Public Class Main
         End If
 
         ' The Modbus menu item is made visible only for a Lab device on USB.
-        If _monitEM.IsMonitEMLab And _monitEM.connectionType = connectionType.USB Then
+        If _monitEM.IsMonitEMLab And _monitEM.connectionType = communicatorClient.connectionType.USB Then
 
             ModBusToolStripMenuItem.Visible = True
         End If

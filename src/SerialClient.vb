@@ -2,7 +2,7 @@ Imports System
 Imports System.IO.Ports
 
 Public Class SerialClient
-    Implements monitEM.communicatorClient
+    Implements communicatorClient
 
     ''' <summary>
     ''' Nothing until Open runs. BytesToRead, Write and Close use it unchecked and throw
@@ -12,7 +12,7 @@ Public Class SerialClient
     Public portNumber As String
     Public portBaudrate As Int32
 
-    Public Property address() As String Implements monitEM.communicatorClient.address
+    Public Property address() As String Implements communicatorClient.address
         Get
             Return portNumber
         End Get
@@ -21,7 +21,7 @@ Public Class SerialClient
         End Set
     End Property
 
-    Public Property speed() As Integer Implements monitEM.communicatorClient.speed
+    Public Property speed() As Integer Implements communicatorClient.speed
         Get
             Return portBaudrate
         End Get
@@ -34,7 +34,7 @@ Public Class SerialClient
         Return port.BytesToRead
     End Function
 
-    Public Function ReadExisting() As String Implements monitEM.communicatorClient.ReadExisting
+    Public Function ReadExisting() As String Implements communicatorClient.ReadExisting
         If port Is Nothing Then Return ""
         If Not port.IsOpen Then Return ""
         If port.BytesToRead > 0 Then Return port.ReadExisting
@@ -42,7 +42,7 @@ Public Class SerialClient
         Return ""
     End Function
 
-    Public Function ReadLine() As String Implements monitEM.communicatorClient.ReadLine
+    Public Function ReadLine() As String Implements communicatorClient.ReadLine
         If port Is Nothing Then Return ""
         If Not port.IsOpen Then Return ""
         ' Waiting bytes need not include a newline. In that case ReadLine throws TimeoutException
@@ -52,11 +52,11 @@ Public Class SerialClient
         Return ""
     End Function
 
-    Public Sub Write(ByVal text As String) Implements monitEM.communicatorClient.Write
+    Public Sub Write(ByVal text As String) Implements communicatorClient.Write
         port.Write(text)
     End Sub
 
-    Public Function IsOpen() As Boolean Implements monitEM.communicatorClient.IsOpen
+    Public Function IsOpen() As Boolean Implements communicatorClient.IsOpen
         If port Is Nothing Then Return False
         If port.IsOpen Then Return True
 
@@ -65,7 +65,7 @@ Public Class SerialClient
         Return False
     End Function
 
-    Public Sub Close() Implements monitEM.communicatorClient.Close
+    Public Sub Close() Implements communicatorClient.Close
         port.Close()
     End Sub
 

@@ -4,7 +4,7 @@ Imports System.Text
 Imports System.Threading
 
 Public Class TelnetClient
-    Implements monitEM.communicatorClient
+    Implements communicatorClient
 
     ''' <summary>
     ''' Used by Open() when no address has been opened yet.
@@ -28,7 +28,7 @@ Public Class TelnetClient
     Dim _bytecount As Int32
     Dim _stream As NetworkStream
 
-    Public Property address() As String Implements monitEM.communicatorClient.address
+    Public Property address() As String Implements communicatorClient.address
         Get
             Return portNumber
         End Get
@@ -37,7 +37,7 @@ Public Class TelnetClient
         End Set
     End Property
 
-    Public Property speed() As Integer Implements monitEM.communicatorClient.speed
+    Public Property speed() As Integer Implements communicatorClient.speed
         Get
             Return portBaudrate
         End Get
@@ -104,14 +104,14 @@ Public Class TelnetClient
 
     End Function
 
-    Public Sub Write(ByVal Text As String) Implements monitEM.communicatorClient.Write
+    Public Sub Write(ByVal Text As String) Implements communicatorClient.Write
         ' ASCII encoding sends characters outside 0-127 as "?".
         _sendbuffer = Encoding.ASCII.GetBytes(Text)
 
         _stream.Write(_sendbuffer, 0, _sendbuffer.Length)
     End Sub
 
-    Public Function ReadExisting() As String Implements monitEM.communicatorClient.ReadExisting
+    Public Function ReadExisting() As String Implements communicatorClient.ReadExisting
         Try
 
             Dim returnData As String = ""
@@ -138,7 +138,7 @@ Public Class TelnetClient
     ''' Works like ReadExisting: it returns whatever one read delivers, not a newline-delimited
     ''' line.
     ''' </summary>
-    Public Function ReadLine() As String Implements monitEM.communicatorClient.ReadLine
+    Public Function ReadLine() As String Implements communicatorClient.ReadLine
         Try
 
             Dim returnData As String = ""
@@ -157,7 +157,7 @@ Public Class TelnetClient
     End Function
 
 
-    Public Sub Close() Implements monitEM.communicatorClient.Close
+    Public Sub Close() Implements communicatorClient.Close
         _connected = False
         ' Throws if the stream was never created.
         _stream.Close()

@@ -17,6 +17,7 @@ Public Interface communicatorClient
         Serial
         Ethernet
         None
+        Auto
     End Enum
 
 

@@ -660,7 +660,7 @@ Public Class monitEM
         End If
         _Connected = False
         If connectionType <> communicatorClient.connectionType.Auto Then
-            If port.Open(adress, speed) = communicatorClient.responseOpen.OK Then 'try connect the serial port
+            If port.Open(adress, speed) = communicatorClient.connectionState.OK Then 'try connect the serial port
                 If getInfoSystem() = responseValue.OK And log.Contains("SW,") And log.Contains("OK") Then
                     If connectionType = communicatorClient.connectionType.Ethernet Or Not GetValue("S_DOWNLOAD") Then
                         workingMode = mode.Normal
@@ -1864,7 +1864,7 @@ loopStats:  _response = _response & port.ReadExisting()
                 port.Close()
 
 
-                If port.Open() = communicatorClient.responseOpen.OK Then
+                If port.Open() = communicatorClient.connectionState.OK Then
                     _Connected = True
                 End If
             End If
