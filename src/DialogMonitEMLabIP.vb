@@ -471,14 +471,13 @@ Public Class DialogMonitEMLabIP
     End Sub
 
     ''' <summary>
-    ''' Keeps each octet within 1 to 254. For example, "" or "0" becomes "001", and "300" becomes
-    ''' "254".
+    ''' Keeps each octet within 0 to 254. For example, "" becomes "001", and "300" becomes "254".
     ''' </summary>
     Private Sub TextBoxIP1_Validating(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles TextBoxIP1.Validating, TextBoxIP2.Validating, TextBoxIP3.Validating
         If sender.text = "" Then
             sender.text = "001"
         End If
-        If sender.text < 1 Then
+        If sender.text < 0 Then
             sender.text = "001"
             Exit Sub
         End If

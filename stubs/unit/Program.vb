@@ -5,13 +5,19 @@ Imports System.Net.Sockets
 Imports System.Threading
 Imports System.Globalization
 
-Module Program
+Public Module Program
     Function Opt(args As String(), name As String, fallback As String) As String
         Dim i = Array.IndexOf(args, name)
         Return If(i >= 0 AndAlso i + 1 < args.Length, args(i + 1), fallback)
     End Function
 
     Sub Main(args As String())
+        Start(args)
+        Thread.Sleep(Timeout.Infinite)
+    End Sub
+
+    ''' <summary>Sets up the unit from the options and starts serving it in the background.</summary>
+    Public Function Start(args As String()) As Unit
         Dim unit As New Unit
         Dim inv = CultureInfo.InvariantCulture
         unit.Lab = args.Contains("--lab")
@@ -28,13 +34,13 @@ Module Program
         Dim pos = Opt(args, "--position", "46.5,6.25,412.4").Split(","c)
         unit.Latitude = Double.Parse(pos(0), inv) : unit.Longitude = Double.Parse(pos(1), inv) : unit.Height = Double.Parse(pos(2), inv)
         Dim records = CInt(Opt(args, "--records", "20"))
-        Dim start = unit.Now().Date.AddHours(8)
+        Dim firstRecord = unit.Now().Date.AddHours(8)
         For Each kind In {"DATA", "LOG", "MAPEM"}
             unit.Files(kind) = New List(Of String) : unit.Backed(kind) = 0
             For f = 1 To CInt(Opt(args, "--" & kind.ToLower & "-files", If(kind = "MAPEM", "1", "2")))
                 Dim sb As New Text.StringBuilder
                 For r = 0 To records - 1
-                    Dim t = start.AddDays(f - 1).AddSeconds(r * 360)
+                    Dim t = firstRecord.AddDays(f - 1).AddSeconds(r * 360)
                     Dim stamp = t.ToString("yyyy/MM/dd,HH:mm:ss", inv)
                     Select Case kind
                         Case "DATA"
@@ -65,13 +71,17 @@ Module Program
         Dim listener As New TcpListener(IPAddress.Loopback, CInt(Opt(args, "--port", "10001")))
         listener.Start()
         Console.WriteLine("monitEM stand-in unit " & unit.Config("SERIAL") & " (" & unit.ProbeName & ", " & unit.Supply & If(unit.Lab, ", lab", "") & ") on 127.0.0.1:" & Opt(args, "--port", "10001"))
-        Do
-            Dim client = listener.AcceptTcpClient()
-            Dim session As New Session(unit, client)
-            Dim t As New Thread(AddressOf session.Run) With {.IsBackground = True}
-            t.Start()
-        Loop
-    End Sub
+        Dim accept As New Thread(
+            Sub()
+                Do
+                    Dim session As New Session(unit, listener.AcceptTcpClient())
+                    Dim t As New Thread(AddressOf session.Run) With {.IsBackground = True}
+                    t.Start()
+                Loop
+            End Sub) With {.IsBackground = True}
+        accept.Start()
+        Return unit
+    End Function
 
     ''' <summary>The unit's home page; the IP search recognises a unit by the configuration link.</summary>
     Sub ServeHomePage(port As Integer)

@@ -22,6 +22,7 @@ Public Class Unit
     Public FirmwareChecked As Boolean, UpdatePending As Boolean
     Public BootUntil As DateTime = DateTime.MinValue
     Public MapemSince As DateTime
+    Public Received As New List(Of String)
     Private ReadOnly rnd As New Random(7)
     Shared ReadOnly Inv As CultureInfo = CultureInfo.InvariantCulture
 
@@ -33,13 +34,13 @@ Public Class Unit
             "DOOR_OPEN,N|RELAY,D|MAPEM_ON,N|TEMP,23.4C|RHUM,45%|LIMIT_WP50,1|SP_ENABLE,Y|SP_BAUDRATE,5|SP_MODE,0|" &
             "L_TYPE,N|L_DOOR,Y|L_RELAY,N|L_RELAY_TIMEOUT,30|F_GAIN_TIMEOUT,30|F_PROBE,Y|L_ETH_MODBUS,N|ETH_SOCKET,Y|" &
             "L_LIGHT_S,Y|L_LIGHT_S_PERIOD,100|L_LIGHT_L,N|L_LIGHT_L_TON,50|L_LIGHT_L_TOFF,150|L_SOUND,N|L_SOUND_TON,20|" &
-            "L_SOUND_TOFF,80|PROBE,21WP180123C1V4").Split("|"c)
+            "L_SOUND_TOFF,80|PROBE,21WP090123C1V4").Split("|"c)
             Dim p = kv.Split(","c)
             Config(p(0)) = p(1)
         Next
     End Sub
 
-    ''' <summary>Probe kinds: single (WPF18 with max fast RMS), eh (E+H, type 5) or double.</summary>
+    ''' <summary>Probe kinds: single (WPF18, type 09, with max fast RMS), eh (E+H, type 5) or double.</summary>
     Public Sub SetProbe(kind As String)
         ProbeKind = kind
         Select Case kind
@@ -243,6 +244,7 @@ Public Class Unit
 
     ''' <summary>Answers one command; Nothing means no answer.</summary>
     Function Handle(command As String, session As Session) As String
+        Received.Add(command)
         Dim head = command.Split("+"c)(0)
         Dim arg = If(command.Contains("+"), command.Substring(command.IndexOf("+"c) + 1), "")
         Select Case head

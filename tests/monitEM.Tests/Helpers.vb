@@ -1,0 +1,108 @@
+Imports System.Threading
+
+''' <summary>Runs the program's forms on a thread of their own and starts stand-in units for the tests.</summary>
+Public Module Helpers
+    Private nextPort As Integer = 10100
+
+    ''' <summary>A stand-in unit on a fresh port; the home page stays off unless asked for.</summary>
+    Public Function StartUnit(ByRef port As Integer, ParamArray options As String()) As MonitEMUnit.Unit
+        port = Interlocked.Increment(nextPort)
+        Dim args As New List(Of String) From {"--port", port.ToString}
+        If Not options.Contains("--web-port") Then args.AddRange({"--web-port", "0"})
+        args.AddRange(options)
+        Return MonitEMUnit.Program.Start(args.ToArray)
+    End Function
+
+    ''' <summary>
+    ''' Runs body on a new thread, as the program's UI thread: the default form instances (Main,
+    ''' dialogs) are per thread, so each test gets fresh ones.
+    ''' </summary>
+    Public Sub OnUi(body As Action)
+        Dim failure As Exception = Nothing
+        Dim t As New Thread(Sub()
+                                Try
+                                    SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+                                    body()
+                                Catch ex As Exception
+                                    failure = ex
+                                Finally
+                                    For Each f In Application.OpenForms.Cast(Of Form).ToList
+                                        f.Dispose()
+                                    Next
+                                End Try
+                            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        If Not t.Join(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("UI thread still running")
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    ''' <summary>Pumps the message loop until the condition holds; False after the timeout.</summary>
+    Public Function WaitFor(condition As Func(Of Boolean), Optional seconds As Double = 15) As Boolean
+        Dim limit = DateTime.Now.AddSeconds(seconds)
+        While DateTime.Now < limit
+            Application.DoEvents()
+            If condition() Then Return True
+            Thread.Sleep(20)
+        End While
+        Return condition()
+    End Function
+
+    ''' <summary>Main as the program starts it: MyApplication.OnCreateMainForm picks the main form.</summary>
+    Public Function OpenMain() As Main
+        Dim app As New App.MyApplication
+        Dim hidden = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        app.GetType.GetMethod("OnCreateMainForm", hidden).Invoke(app, Nothing)
+        Dim main As Main = app.GetType.GetProperty("MainForm", hidden).GetValue(app)
+        main.Show()
+        Return main
+    End Function
+
+    ''' <summary>Main connected to a unit over Ethernet the way File > Connect through Ethernet does.</summary>
+    Public Function ConnectedMain(port As Integer) As Main
+        App.Settings.lastIPMonitEMLab = "127.0.0.1"
+        App.Settings.lastPortMonitEMLab = port
+        App.Settings.ConnectEthernetAtStartup = True
+        Dim main = OpenMain()
+        Assert.True(WaitFor(Function() main.ToolStripStatusLabel1.Text.StartsWith(App.Resources.MonitemConnected)), main.ToolStripStatusLabel1.Text)
+        App.Settings.ConnectEthernetAtStartup = False
+        Return main
+    End Function
+
+    ''' <summary>
+    ''' Answers every message box that opens while the returned timer runs, and keeps what it said.
+    ''' </summary>
+    Public Function AnswerMessages(answer As DialogResult, said As List(Of String)) As Windows.Forms.Timer
+        Dim timer As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each f In Application.OpenForms.Cast(Of Form).ToList
+                                       If f.GetType.Name = "MessageBoxForm" AndAlso f.Visible Then
+                                           said.Add(MessageText(f))
+                                           f.DialogResult = answer
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    Private Function MessageText(box As Form) As String
+        For Each field In box.GetType.GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            If field.FieldType Is GetType(String) AndAlso field.Name.ToLower.Contains("text") Then Return CStr(field.GetValue(box))
+        Next
+        Return box.Text
+    End Function
+
+    ''' <summary>Runs action once on the first visible form of type T, from inside its modal loop.</summary>
+    Public Sub WhenShown(Of T As Form)(action As Action(Of T))
+        Dim timer As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim f = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
+                                   If f IsNot Nothing Then
+                                       timer.Stop()
+                                       action(f)
+                                   End If
+                               End Sub
+        timer.Start()
+    End Sub
+End Module
