@@ -26,4 +26,4 @@ if [ $unit = 1 ]; then
       while :; do socat pty,link=/tmp/ttyCOM0,raw,echo=0,wait-slave tcp:127.0.0.1:10001 & wait $!; sleep 0.2; done ) & pids+=($!)
   fi
 fi
-cd "$top/src/bin/Release/net48" && MONO_IOMAP=all LD_PRELOAD="$top/stubs/ptyshim/ptyshim.so" mono monitEM.exe
+cd "$top/src/bin/Release/net48" && MONO_IOMAP=all LD_PRELOAD="$top/stubs/ptyshim/ptyshim.so" mono --debug monitEM.exe
