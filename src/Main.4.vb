@@ -495,7 +495,7 @@ Partial Public Class Main
     End Sub
 
     Private Sub Main_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
-        If e.Control = True And e.Alt = True AndAlso e.KeyValue = &H44 Then 'Stand for Ctrl+Alt+D
+        If e.Control = True And e.Alt = True AndAlso e.KeyCode = &H44 Then 'Stand for Ctrl+Alt+D (KeyCode, since Mono's KeyValue keeps the modifiers)
             mode = 2
             updateUIMode()
         End If

@@ -93,6 +93,11 @@ Public Module Helpers
         Return box.Text
     End Function
 
+    ''' <summary>Keys pressed on a form, as its KeyDown sees them.</summary>
+    Public Sub PressKeys(form As Form, keys As Keys)
+        form.GetType.GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {New KeyEventArgs(keys)})
+    End Sub
+
     ''' <summary>Runs action once on the first visible form of type T, from inside its modal loop.</summary>
     Public Sub WhenShown(Of T As Form)(action As Action(Of T))
         Dim timer As New Windows.Forms.Timer With {.Interval = 100}
