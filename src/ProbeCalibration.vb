@@ -7,7 +7,8 @@ Public Class ProbeCalibration
 
     Private Sub ButtonWrite_Click(sender As Object, e As EventArgs) Handles ButtonWrite.Click
         ButtonWrite.Enabled = False
-        If Main._monitEM.setCalibration(TextBoxCalibration.Text) = monitEM.responseValue.OK Then
+        ' setCalibration reads rows ended by CRLF, whatever line ends the text box holds.
+        If Main._monitEM.setCalibration(TextBoxCalibration.Text.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)) = monitEM.responseValue.OK Then
             MsgBox("Calibration has been written to the probe", MsgBoxStyle.Information)
         Else
             MsgBox("Calibration has not been written. Please try again.", MsgBoxStyle.Critical)

@@ -1,4 +1,3 @@
-Imports System.Diagnostics
 
 ''' <summary>Jobs 1 to 4: start and search, USB serial, Ethernet, live values.</summary>
 <Collection("ui")>
@@ -19,23 +18,13 @@ Public Class ConnectionTests
     Public Sub FindsAUnitOnAUsbSerialPortByItself()
         Dim port As Integer
         Dim unit = StartUnit(port, "--register", "/tmp/ttyCOMtest", "--probe", "eh")
-        Dim bridge = Process.Start("socat", "pty,link=/tmp/ttyCOMtest,raw,echo=0 tcp:127.0.0.1:" & port)
-        Try
-            OnUi(Sub()
-                     Dim main = OpenMain()
-                     Assert.True(WaitFor(Function() main.ToolStripStatusLabel1.Text = App.Resources.MonitemConnected), main.ToolStripStatusLabel1.Text)
-                     Assert.Equal("2v38a", main.LabelFirmware.Text)
-                     Assert.Equal("21WP050042", main.PROBE.Text)
-                     ' E and H come in turn from the two channels of the E+H probe.
-                     Assert.True(WaitFor(Function() main.LabelElectricFieldValueTotal.Text <> "" And main.LabelMagneticFieldValueTotal.Text <> ""))
-                     Assert.Contains("SAMPLE_CHANNEL+2", unit.Received)
-                 End Sub)
-        Finally
-            bridge.Kill()
-            Using key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("HARDWARE\DEVICEMAP\SERIALCOMM", True)
-                key.DeleteValue("\Device\USBSER000", False)
-            End Using
-        End Try
+        OverUsb(port, Sub(main)
+                          Assert.Equal("2v38a", main.LabelFirmware.Text)
+                          Assert.Equal("21WP050042", main.PROBE.Text)
+                          ' E and H come in turn from the two channels of the E+H probe.
+                          Assert.True(WaitFor(Function() main.LabelElectricFieldValueTotal.Text <> "" And main.LabelMagneticFieldValueTotal.Text <> ""))
+                          Assert.Contains("SAMPLE_CHANNEL+2", unit.Received)
+                      End Sub)
     End Sub
 
     <Fact>

@@ -1,4 +1,5 @@
 Imports System.Threading
+Imports System.Diagnostics
 
 ''' <summary>Runs the program's forms on a thread of their own and starts stand-in units for the tests.</summary>
 Public Module Helpers
@@ -92,6 +93,46 @@ Public Module Helpers
         Next
         Return box.Text
     End Function
+
+    ''' <summary>Answers the next file dialog (Mono's own form) with the given path.</summary>
+    Public Sub ChooseFile(path As String)
+        Dim timer As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   Dim dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "DialogForm" AndAlso f.Visible)
+                                   If dialog Is Nothing Then Return
+                                   timer.Stop()
+                                   Dim all = AllControls(dialog)
+                                   all.OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                                   all.OfType(Of Button).First(Function(b) b.Text.Contains("Save") Or b.Text.Contains("Open")).PerformClick()
+                               End Sub
+        timer.Start()
+    End Sub
+
+    Private Function AllControls(parent As Control) As List(Of Control)
+        Dim found As New List(Of Control)
+        For Each c As Control In parent.Controls
+            found.Add(c)
+            found.AddRange(AllControls(c))
+        Next
+        Return found
+    End Function
+
+    ''' <summary>Main connected to a unit over the USB serial bridge, found by itself.</summary>
+    Public Sub OverUsb(port As Integer, test As Action(Of Main))
+        Dim bridge = Process.Start("socat", "pty,link=/tmp/ttyCOMtest,raw,echo=0 tcp:127.0.0.1:" & port)
+        Try
+            OnUi(Sub()
+                     Dim main = OpenMain()
+                     Assert.True(WaitFor(Function() main.ToolStripStatusLabel1.Text = App.Resources.MonitemConnected), main.ToolStripStatusLabel1.Text)
+                     test(main)
+                 End Sub)
+        Finally
+            bridge.Kill()
+            Using key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("HARDWARE\DEVICEMAP\SERIALCOMM", True)
+                key.DeleteValue("\Device\USBSER000", False)
+            End Using
+        End Try
+    End Sub
 
     ''' <summary>Keys pressed on a form, as its KeyDown sees them.</summary>
     Public Sub PressKeys(form As Form, keys As Keys)
