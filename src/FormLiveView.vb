@@ -119,11 +119,11 @@ Public Class FormLiveView
                 Chart1.Series(1).Points.RemoveAt(0)
             End If
             Chart1.Series(0).Points.AddXY(DateTime.Now, instantField)
+            FieldSumOfInstantField += instantField
             ' Double.MinValue marks an argument that was not supplied.
             If averageField > Double.MinValue Then
                 FieldAverage = averageField
             Else
-                FieldSumOfInstantField += instantField
                 ' Running mean of the points in series 0: with 2 and 4 the sum is 6 and the mean
                 ' is 3. Count is at least 1 here, after the AddXY above.
                 FieldAverage = FieldSumOfInstantField / Chart1.Series(0).Points.Count

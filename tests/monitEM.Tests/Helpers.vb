@@ -14,27 +14,47 @@ Public Module Helpers
         Return MonitEMUnit.Program.Start(args.ToArray)
     End Function
 
+    Private ReadOnly work As New Concurrent.BlockingCollection(Of Action)
+    Private ReadOnly timers As New List(Of Windows.Forms.Timer)
+    Private uiThread As Thread
+
     ''' <summary>
-    ''' Runs body on a new thread, as the program's UI thread: the default form instances (Main,
-    ''' dialogs) are per thread, so each test gets fresh ones.
+    ''' Runs body on the one UI thread of the tests (Mono's WinForms marshals to the first such
+    ''' thread), then disposes the forms and timers it left, so the next test gets fresh default
+    ''' form instances (Main, dialogs).
     ''' </summary>
     Public Sub OnUi(body As Action)
+        SyncLock work
+            If uiThread Is Nothing Then
+                uiThread = New Thread(Sub()
+                                          SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+                                          For Each item In work.GetConsumingEnumerable()
+                                              item()
+                                          Next
+                                      End Sub) With {.IsBackground = True}
+                uiThread.SetApartmentState(ApartmentState.STA)
+                uiThread.Start()
+            End If
+        End SyncLock
         Dim failure As Exception = Nothing
-        Dim t As New Thread(Sub()
-                                Try
-                                    SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
-                                    body()
-                                Catch ex As Exception
-                                    failure = ex
-                                Finally
-                                    For Each f In Application.OpenForms.Cast(Of Form).ToList
-                                        f.Dispose()
-                                    Next
-                                End Try
-                            End Sub)
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        If Not t.Join(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("UI thread still running")
+        Dim done As New ManualResetEventSlim
+        work.Add(Sub()
+                     Try
+                         body()
+                     Catch ex As Exception
+                         failure = ex
+                     Finally
+                         For Each t In timers
+                             t.Dispose()
+                         Next
+                         timers.Clear()
+                         For Each f In Application.OpenForms.Cast(Of Form).ToList
+                             f.Dispose()
+                         Next
+                         done.Set()
+                     End Try
+                 End Sub)
+        If Not done.Wait(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("UI thread still running")
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
@@ -75,6 +95,7 @@ Public Module Helpers
     ''' </summary>
     Public Function AnswerMessages(answer As DialogResult, said As List(Of String)) As Windows.Forms.Timer
         Dim timer As New Windows.Forms.Timer With {.Interval = 100}
+        timers.Add(timer)
         AddHandler timer.Tick, Sub()
                                    For Each f In Application.OpenForms.Cast(Of Form).ToList
                                        If f.GetType.Name = "MessageBoxForm" AndAlso f.Visible Then
@@ -97,6 +118,7 @@ Public Module Helpers
     ''' <summary>Answers the next file dialog (Mono's own form) with the given path.</summary>
     Public Sub ChooseFile(path As String)
         Dim timer As New Windows.Forms.Timer With {.Interval = 200}
+        timers.Add(timer)
         AddHandler timer.Tick, Sub()
                                    Dim dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "DialogForm" AndAlso f.Visible)
                                    If dialog Is Nothing Then Return
@@ -142,6 +164,7 @@ Public Module Helpers
     ''' <summary>Runs action once on the first visible form of type T, from inside its modal loop.</summary>
     Public Sub WhenShown(Of T As Form)(action As Action(Of T))
         Dim timer As New Windows.Forms.Timer With {.Interval = 100}
+        timers.Add(timer)
         AddHandler timer.Tick, Sub()
                                    Dim f = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
                                    If f IsNot Nothing Then

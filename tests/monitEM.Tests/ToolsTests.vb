@@ -71,6 +71,7 @@ Public Class ToolsTests
                  AnswerMessages(DialogResult.OK, said)
                  WhenShown(Of GPSPosition)(Sub(dialog)
                                                Dim save As New Windows.Forms.Timer With {.Interval = 200}
+                                               AddHandler dialog.FormClosed, Sub() save.Dispose()
                                                AddHandler save.Tick, Sub()
                                                                          If dialog.ButtonLaunch.Enabled Then save.Stop() : dialog.ButtonLaunch.PerformClick()
                                                                      End Sub
