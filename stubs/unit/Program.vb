@@ -35,6 +35,7 @@ Public Module Program
         unit.Latitude = Double.Parse(pos(0), inv) : unit.Longitude = Double.Parse(pos(1), inv) : unit.Height = Double.Parse(pos(2), inv)
         Dim records = CInt(Opt(args, "--records", "20"))
         Dim firstRecord = unit.Now().Date.AddHours(8)
+        unit.MapemSince = DateTime.MinValue ' the recorded MapEM lines carry a fix
         For Each kind In {"DATA", "LOG", "MAPEM"}
             unit.Files(kind) = New List(Of String) : unit.Backed(kind) = 0
             For f = 1 To CInt(Opt(args, "--" & kind.ToLower & "-files", If(kind = "MAPEM", "1", "2")))
@@ -49,7 +50,6 @@ Public Module Program
                         Case "LOG"
                             sb.Append(t.ToString("yyyy/MM/dd HH:mm:ss", inv) & " " & If(r = 0, "power on", "measurement stored " & r) & vbCrLf)
                         Case "MAPEM"
-                            unit.MapemSince = DateTime.MinValue
                             sb.Append(stamp & "," & unit.GpsLine().Replace(";", ","))
                     End Select
                 Next

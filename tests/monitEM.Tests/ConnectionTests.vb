@@ -61,7 +61,7 @@ Public Class ConnectionTests
                  dialog.TextBoxIP1.Text = "127" : dialog.TextBoxIP2.Text = "0" : dialog.TextBoxIP3.Text = "0"
                  dialog.TextBoxPort.Text = port.ToString
                  dialog.OK_Button.PerformClick()
-                 Assert.True(WaitFor(Function() dialog.OK_Button.Enabled, 60), dialog.ProgressBar.Value & " tested")
+                 Assert.True(WaitFor(Function() dialog.OK_Button.Enabled, 60))
                  Dim row = dialog.ListView1.Items.Cast(Of ListViewItem).Single
                  Assert.Equal({"127.0.0.1", "communication OK", "Click to connect"}, row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Take(3).Select(Function(s) s.Text).ToArray)
              End Sub)

@@ -175,7 +175,7 @@ Public Class ToolsTests
                  main.ButtonProbeCalib.PerformClick()
                  ' Two blocks of six rows; the first row holds values 1, 7 and 13 of the unit's list.
                  Dim rows = table.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
-                 Assert.True(12 = rows.Length, String.Join(" ", unit.Received) & "|" & table)
+                 Assert.Equal(12, rows.Length)
                  Assert.Equal("1.01" & vbTab & "1.07" & vbTab & "1.13", rows(0))
                  Assert.Equal({"Calibration has been written to the probe"}, said)
              End Sub)
