@@ -6,9 +6,10 @@
 set -u
 top=$(cd "$(dirname "$0")" && pwd)
 [ -f "$top/src/bin/Release/net48/monitEM.exe" ] || "$top/build.sh" || exit 1
-usb=1; unit=1; args=()
+usb=1; unit=1; port=10001; prev=; args=()
 for a in "$@"; do
   case "$a" in --no-usb) usb=0 ;; --no-unit) unit=0 ;; *) args+=("$a") ;; esac
+  [ "$prev" = --port ] && port=$a; prev=$a
 done
 pids=()
 trap 'kill "${pids[@]}" 2>/dev/null' EXIT
@@ -23,7 +24,7 @@ if [ $unit = 1 ]; then
   if [ $usb = 1 ]; then
     # A new bridge each time the program closes the port (as after a restart of the unit).
     ( trap 'kill $(jobs -p) 2>/dev/null; exit' TERM
-      while :; do socat pty,link=/tmp/ttyCOM0,raw,echo=0,wait-slave tcp:127.0.0.1:10001 & wait $!; sleep 0.2; done ) & pids+=($!)
+      while :; do socat pty,link=/tmp/ttyCOM0,raw,echo=0,wait-slave tcp:127.0.0.1:$port & wait $!; sleep 0.2; done ) & pids+=($!)
   fi
 fi
 cd "$top/src/bin/Release/net48" && MONO_IOMAP=all LD_PRELOAD="$top/stubs/ptyshim/ptyshim.so" mono --debug monitEM.exe

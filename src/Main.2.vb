@@ -47,6 +47,7 @@ Partial Public Class Main
             ElseIf _monitEM.firmwareNumerique < 1.2 Then
                 If MsgBox(My.Resources.FirmwareOutdated & Environment.NewLine & My.Resources.IfNotSoftwareClose, MsgBoxStyle.YesNo) = MsgBoxResult.No Then
                     Me.Close()
+                    Exit Sub
                 Else
                     Timer1.Stop()
                     FirmwareUpdate.firmwarePath = My.Application.Info.DirectoryPath & "\content\ROMv1.hex"
@@ -116,7 +117,7 @@ Partial Public Class Main
                 ToolStripStatusLabel1.Text = My.Resources.MonitEMSearching
             End If
 
-        Else
+        ElseIf _monitEM.isConnected Then
             ' The clock shown is moved forward one second per tick. If TryParse fails, it starts
             ' from DateTime.MinValue. The "/" in the format is the culture's date separator.
             If TIME.Text <> "" Then
@@ -218,7 +219,7 @@ Partial Public Class Main
 
                             ElseIf _monitEM.isDobleProbe Then
                                 LowFrequencyLimitToolStripMenuItem.Visible = False
-                                GroupBoxFieldDobleValue.Text = My.Resources.FieldIn & "V/m"
+                                GroupBoxFieldDobleValue.Text = My.Resources.FieldIn & " V/m"
                                 Label2.Text = monitEMprobe.frequencies
                                 LabelProbe1.Text = monitEMprobe.frequencies
                                 LabelProbe1.Font = New Drawing.Font(LabelProbe1.Font.FontFamily, 9)

@@ -94,8 +94,8 @@ Partial Public Class Main
                     ' Every branch above ends without a newline, and this line ends the column
                     ' line.
                     versonHead = versonHead & Environment.NewLine
-                    ' AppendAllText adds to a file picked in the dialog instead of replacing it.
-                    System.IO.File.AppendAllText(path, versonHead)
+                    ' The header replaces a file picked in the dialog; the records go after it.
+                    System.IO.File.WriteAllText(path, versonHead)
                 End If
                 System.IO.File.AppendAllText(path, ligneSave)
             Next i
@@ -153,7 +153,7 @@ Partial Public Class Main
                     versonHead = versonHead & Environment.NewLine
 
                     ' Same header-once and append rules as SaveData.
-                    System.IO.File.AppendAllText(path, versonHead)
+                    System.IO.File.WriteAllText(path, versonHead)
                 End If
 
                 System.IO.File.AppendAllText(path, ligneSave)
@@ -182,7 +182,9 @@ Partial Public Class Main
             ' file.
             Dim nbLines As String = _monitEM.getListLog()
             For i As Integer = 0 To nbLines - 1
-                ' Each log entry is appended as the station returns it.
+                ' The first entry replaces a file picked in the dialog; each next one is appended
+                ' as the station returns it.
+                If i = 0 Then System.IO.File.WriteAllText(path, "")
                 System.IO.File.AppendAllText(path, _monitEM.getLog((i + 1), nbLines))
             Next i
             ToolStripStatusLabel2.Text = ""
@@ -255,9 +257,10 @@ Partial Public Class Main
             LabelBatterySOC.Visible = True
             LabelBattery.Visible = True
             CheckBoxBatteryAlarm.Visible = True
-            LabelLimitBattery.Visible = True
-            A_BATTERY.Visible = True
-            Label_per_battery.Visible = True
+            ' The battery alarm limit shows only in Advanced and Debug mode, as updateUIMode sets.
+            LabelLimitBattery.Visible = mode <> 0
+            A_BATTERY.Visible = mode <> 0
+            Label_per_battery.Visible = mode <> 0
             LabelPanelSolarValue.Visible = True
             LabelPanelSolar.Visible = True
             ' Supply values 1 and 3 are the external supply, shown as an empty bar.

@@ -484,7 +484,7 @@ Partial Public Class Main
         GroupBoxCommunication.Visible = Not _monitEM.Modbus_TCP_IP
     End Sub
 
-    Private Sub Main_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+    Private Sub Main_FormClosing(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.FormClosing
 
         ' Only a connected device has its working mode set back.
         If _monitEM.isConnected Then

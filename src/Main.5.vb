@@ -179,9 +179,9 @@ Partial Public Class Main
                                 HTTPS_ON.Checked = True
                             End If
                         Case L_LIGHT_L_TOFF.Name, L_LIGHT_L_TON.Name
-                            ' The times are compared as text. When the off time sorts before the
+                            ' The times are compared as numbers. When the off time is below the
                             ' on time, the field is not sent.
-                            If L_LIGHT_L_TOFF.Text < L_LIGHT_L_TON.Text Then Continue For
+                            If Val(L_LIGHT_L_TOFF.Text) < Val(L_LIGHT_L_TON.Text) Then Continue For
 
                     End Select
                     _monitEM.update(ctrl.Name, ctrl.Text)
@@ -303,7 +303,7 @@ Partial Public Class Main
 #End Region
 
     Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
-        Me.Dispose()
+        Me.Close()
 
     End Sub
 

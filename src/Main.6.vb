@@ -409,13 +409,18 @@ Partial Public Class Main
 
     Private Sub ButtonConnect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles ButtonConnect.Click
-        ' The unit is put back into Normal mode before the link is closed.
+        ' The unit is put back into Normal mode before the link is closed. As in Reset, the
+        ' Ethernet menu stays disabled after Ethernet, so Connect tries the same link again.
         If _monitEM.isConnected Then
             _monitEM.workingMode = monitEM.mode.Normal
+            ConnectThroughEthernetToolStripMenuItem.Enabled = _monitEM.connectionType <> communicatorClient.connectionType.Ethernet
             _monitEM.Close()
 
             connectAuto = False
             blockButton()
+            cleanFieldValues()
+            ButtonConnect.Text = My.Resources.Connect
+            ToolStripStatusLabel1.Text = My.Resources.MonitEMDisconnected
 
         Else
             connectAuto = True

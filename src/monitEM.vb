@@ -1076,8 +1076,8 @@ Public Class monitEM
                 Exit While
             End If
             ' An Ethernet connection skips all modem steps and waits directly for the server reply
-            ' at step 11. This check runs on every pass once the marker is in the trace.
-            If log.Contains("ETHERNET_CONNECTION_START") Then
+            ' at step 11. It only moves forward, so a failed test (99) stays failed.
+            If log.Contains("ETHERNET_CONNECTION_START") And complete < 11 Then
                 complete = 11
             End If
 

@@ -18,6 +18,8 @@ Public Class ConfigurationTests
                  main.IP_PATH.Text = "data"
                  main.IP_HOST.Text = "https://host.example"
                  main.L_LIGHT_L.Checked = True
+                 main.L_LIGHT_L_TON.Text = "60"
+                 main.L_LIGHT_L_TOFF.Text = "200"
                  main.L_SOUND_TON.Text = "30"
                  main.T_WINDOWS.SelectedIndex = 0
                  main.CheckBoxTemperatureAlarm.Checked = False
@@ -26,7 +28,8 @@ Public Class ConfigurationTests
                  Assert.True(WaitFor(Function() main.ToolStripStatusLabel1.Text = App.Resources.MonitEMupdated))
                  Dim expected = {"WRITE_CONFIG+A_LEVEL,35", "WRITE_CONFIG+A_TEMP_MAX,0", "WRITE_CONFIG+A_TEMP_MIN,0",
                                  "WRITE_CONFIG+T_WINDOWS,1", "WRITE_CONFIG+IP_PATH,/data", "WRITE_CONFIG+IP_HOST,host.example",
-                                 "WRITE_CONFIG+HTTPS_ON,Y", "WRITE_CONFIG+L_SOUND_TON,30", "WRITE_CONFIG+L_LIGHT_L,Y"}
+                                 "WRITE_CONFIG+HTTPS_ON,Y", "WRITE_CONFIG+L_SOUND_TON,30", "WRITE_CONFIG+L_LIGHT_L,Y",
+                                 "WRITE_CONFIG+L_LIGHT_L_TON,60", "WRITE_CONFIG+L_LIGHT_L_TOFF,200"}
                  Assert.Equal(expected.OrderBy(Function(c) c, StringComparer.Ordinal),
                               Writes(unit).Where(Function(c) Not c.StartsWith("WRITE_TIME")).OrderBy(Function(c) c, StringComparer.Ordinal))
                  Assert.Single(Writes(unit).Where(Function(c) c.StartsWith("WRITE_TIME+" & Now.ToString("yyyy/MM/dd"))))
@@ -63,8 +66,13 @@ Public Class ConfigurationTests
                  Assert.True(WaitFor(Function() main.ToolStripStatusLabel1.Text.StartsWith(App.Resources.MonitemConnected), 20))
                  main.ButtonConnect.PerformClick()
                  Assert.False(main._monitEM.isConnected)
+                 WaitFor(Function() False, 2) ' the polling goes on while disconnected
+                 Assert.Equal(App.Resources.Connect, main.ButtonConnect.Text)
                  main.ButtonConnect.PerformClick()
                  Assert.True(WaitFor(Function() main._monitEM.isConnected))
+                 ' Exit ends the program's loop; the unit is set back to Normal and left alone.
+                 RunUntilClosed(main, AddressOf main.ExitToolStripMenuItem.PerformClick)
+                 Assert.Equal("MODE+N", unit.Received.Last)
              End Sub)
     End Sub
 

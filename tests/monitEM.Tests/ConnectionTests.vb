@@ -68,7 +68,7 @@ Public Class ConnectionTests
     End Sub
 
     <Fact>
-    Public Sub FirmwareBetween2And224IsOfferedTheUpdate()
+    Public Sub FirmwareBetween2And224IsOfferedTheUpdateAndBelow12ClosesOnNo()
         Dim port As Integer
         StartUnit(port, "--firmware", "2v20a")
         OnUi(Sub()
@@ -76,6 +76,20 @@ Public Class ConnectionTests
                  AnswerMessages(DialogResult.No, said)
                  ConnectedMain(port)
                  Assert.Equal({App.Resources.FirmwareNewDetected}, said)
+             End Sub)
+        ' No to the forced update closes the program: the unit is set back to Normal and left alone.
+        Dim unit = StartUnit(port, "--firmware", "1v10")
+        OnUi(Sub()
+                 Dim said As New List(Of String)
+                 AnswerMessages(DialogResult.No, said)
+                 App.Settings.lastIPMonitEMLab = "127.0.0.1"
+                 App.Settings.lastPortMonitEMLab = port
+                 App.Settings.ConnectEthernetAtStartup = True
+                 RunUntilClosed(OpenMain(), Sub()
+                                            End Sub)
+                 App.Settings.ConnectEthernetAtStartup = False
+                 Assert.Equal("MODE+N", unit.Received.Last)
+                 Assert.Equal({App.Resources.FirmwareOutdated & Environment.NewLine & App.Resources.IfNotSoftwareClose}, said)
              End Sub)
     End Sub
 

@@ -156,6 +156,15 @@ Public Module Helpers
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Runs the form's own message loop, as the program's start does, with action done inside it;
+    ''' returns when the loop ends (OnUi's time limit tells a loop that never ends).
+    ''' </summary>
+    Public Sub RunUntilClosed(form As Form, action As Action)
+        WhenShown(Of Form)(Sub(f) action())
+        Application.Run(form)
+    End Sub
+
     ''' <summary>Keys pressed on a form, as its KeyDown sees them.</summary>
     Public Sub PressKeys(form As Form, keys As Keys)
         form.GetType.GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {New KeyEventArgs(keys)})
