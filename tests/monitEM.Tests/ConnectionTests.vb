@@ -82,11 +82,8 @@ Public Class ConnectionTests
         OnUi(Sub()
                  Dim said As New List(Of String)
                  AnswerMessages(DialogResult.No, said)
-                 App.Settings.lastIPMonitEMLab = "127.0.0.1"
-                 App.Settings.lastPortMonitEMLab = port
-                 App.Settings.ConnectEthernetAtStartup = True
-                 RunUntilClosed(OpenMain(), Sub()
-                                            End Sub)
+                 RunUntilClosed(OpenMainOverEthernet(port), Sub()
+                                                            End Sub)
                  App.Settings.ConnectEthernetAtStartup = False
                  Assert.Equal("MODE+N", unit.Received.Last)
                  Assert.Equal({App.Resources.FirmwareOutdated & Environment.NewLine & App.Resources.IfNotSoftwareClose}, said)

@@ -79,12 +79,17 @@ Public Module Helpers
         Return main
     End Function
 
-    ''' <summary>Main connected to a unit over Ethernet the way File > Connect through Ethernet does.</summary>
-    Public Function ConnectedMain(port As Integer) As Main
+    ''' <summary>Main opened with the settings File > Connect through Ethernet saves, connect at startup set.</summary>
+    Public Function OpenMainOverEthernet(port As Integer) As Main
         App.Settings.lastIPMonitEMLab = "127.0.0.1"
         App.Settings.lastPortMonitEMLab = port
         App.Settings.ConnectEthernetAtStartup = True
-        Dim main = OpenMain()
+        Return OpenMain()
+    End Function
+
+    ''' <summary>Main connected to a unit over Ethernet the way File > Connect through Ethernet does.</summary>
+    Public Function ConnectedMain(port As Integer) As Main
+        Dim main = OpenMainOverEthernet(port)
         Assert.True(WaitFor(Function() main.ToolStripStatusLabel1.Text.StartsWith(App.Resources.MonitemConnected)), main.ToolStripStatusLabel1.Text)
         App.Settings.ConnectEthernetAtStartup = False
         Return main

@@ -91,6 +91,19 @@ Public Class ToolsTests
         Assert.Contains("MODE+M", unit.Received)
     End Sub
 
+    ''' <summary>Runs the communication test from its dialog and returns what the dialog told.</summary>
+    Private Shared Function CommunicationTestLog(main As Main) As String
+        Dim log As String = ""
+        WhenShown(Of Testcommunication)(Sub(dialog)
+                                            dialog.Button1.PerformClick()
+                                            log = dialog.TextBoxLogCommunication.Text
+                                            dialog.OK_Button.PerformClick()
+                                        End Sub)
+        main.ButtonComunicationTest.PerformClick()
+        Assert.True(WaitFor(Function() log <> "", 40))
+        Return log
+    End Function
+
     <Fact>
     Public Sub CommunicationTestReportsEachStepOfTheModemTrace()
         Dim port As Integer
@@ -100,14 +113,7 @@ Public Class ToolsTests
                           main.S_PIN.Text = "1234"
                           main.ButtonUpdate.PerformClick()
                           Assert.True(WaitFor(Function() main.ToolStripStatusLabel1.Text = App.Resources.MonitEMupdated))
-                          Dim log As String = ""
-                          WhenShown(Of Testcommunication)(Sub(dialog)
-                                                              dialog.Button1.PerformClick()
-                                                              log = dialog.TextBoxLogCommunication.Text
-                                                              dialog.OK_Button.PerformClick()
-                                                          End Sub)
-                          main.ButtonComunicationTest.PerformClick()
-                          Assert.True(WaitFor(Function() log <> "", 40))
+                          Dim log = CommunicationTestLog(main)
                           For Each stepText In {App.Resources.modemSwitchON, App.Resources.ModelEqual & "TC63", App.Resources.SIMPINAccepted,
                                                 App.Resources.ModemRegistered, App.Resources.CoverageEqual & "+18,99", App.Resources.DataConnectionAccepted,
                                                 "100%", App.Resources.DataSentControlCenter, App.Resources.ConterCenterOK, App.Resources.ModemTurnedOff}
@@ -125,14 +131,7 @@ Public Class ToolsTests
         OverUsb(port, Sub(main)
                           Dim said As New List(Of String)
                           AnswerMessages(DialogResult.No, said)
-                          Dim log As String = ""
-                          WhenShown(Of Testcommunication)(Sub(dialog)
-                                                              dialog.Button1.PerformClick()
-                                                              log = dialog.TextBoxLogCommunication.Text
-                                                              dialog.OK_Button.PerformClick()
-                                                          End Sub)
-                          main.ButtonComunicationTest.PerformClick()
-                          Assert.True(WaitFor(Function() log <> "", 40))
+                          Dim log = CommunicationTestLog(main)
                           Assert.Single(Text.RegularExpressions.Regex.Matches(log, App.Resources.ErrorMonitEMLabisNotConnected))
                           Assert.Single(said)
                           Assert.StartsWith("Connection has not been succesfull", said(0))
