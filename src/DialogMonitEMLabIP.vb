@@ -192,12 +192,12 @@ Public Class DialogMonitEMLabIP
                 ProgressBar.Value += 1
             End If
 
-            'update listview if IP found
-            If IPListFound.Count > ListView1.Items.Count Then 'update GUI if new IP found
+            'update listview with each IP found since the last report
+            While IPListFound.Count > ListView1.Items.Count 'update GUI if new IP found
                 'Prepare the row to be added to the ListView control.
-                Dim item1 As New ListViewItem(IPListFound(IPListFound.Count - 1))
+                Dim item1 As New ListViewItem(IPListFound(ListView1.Items.Count))
                 ListView1.Items.Add(item1)
-            End If
+            End While
         End SyncLock
 
     End Sub
@@ -262,9 +262,9 @@ Public Class DialogMonitEMLabIP
     ''' <remarks></remarks>
     Private Sub ButtonConnect_Click(sender As System.Object, e As System.EventArgs) Handles ButtonConnect.Click
 
-        If Utils.Network.IsIpAddressValid(TextBoxMonitEMIP.Text) Then
+        ' The port must be numeric too, for CInt below.
+        If Utils.Network.IsIpAddressValid(TextBoxMonitEMIP.Text) And IsNumeric(TextBoxPort.Text) Then
             My.Settings.lastIPMonitEMLab = TextBoxMonitEMIP.Text
-            ' CInt requires numeric port text.
             My.Settings.lastPortMonitEMLab = CInt(TextBoxPort.Text)
             My.Settings.ConnectEthernetAtStartup = CheckBoxConnectAtStartup.Checked
             My.Settings.Save()
@@ -366,7 +366,10 @@ Public Class DialogMonitEMLabIP
                 IPListItems(0) = IPtotest
                 IPListItems(1) = message
 
-                IPListFound.Add(IPListItems) 'add this IP to the IP list
+                ' The list is shared by the test workers and read by the UI thread under the same lock.
+                SyncLock LockObject
+                    IPListFound.Add(IPListItems) 'add this IP to the IP list
+                End SyncLock
 
                 'close connection 
                 TelnTest.Close()

@@ -75,7 +75,8 @@ Public Class DialogSerialPort
 
     Private Sub savePametersToUnit()
 
-        Dim baud As baudrate
+        ' With no rate chosen, 19200 is written, the rate OK_Button saves then.
+        Dim baud As baudrate = baudrate.b_19200
         Dim mode As serialMode
 
         Select Case ComboBoxBaudrate.SelectedItem

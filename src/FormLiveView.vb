@@ -130,7 +130,9 @@ Public Class FormLiveView
             End If
             Chart1.Series(1).Points.AddXY(DateTime.Now, FieldAverage)
             If FastField > Double.MinValue Then
-                ' Series 2 exists only when the probe has the max fast feature.
+                ' Series 2 exists only when the probe has the max fast feature. It keeps at most
+                ' _GraphSize points too.
+                If Chart1.Series(2).Points.Count >= _GraphSize Then Chart1.Series(2).Points.RemoveAt(0)
                 Chart1.Series(2).Points.AddXY(DateTime.Now, FastField)
             End If
             Chart1.ChartAreas(0).RecalculateAxesScale()

@@ -74,12 +74,13 @@ Public Class GPSPosition
                 ' on the same line with GSA after GGA.
                 GPS.decodeGGA(tmps.Substring(index, indexb - index - 1), strUnit, lat1, NS, lon1, WO, hhmms, success, MyGpsPosition.precision, MyGpsPosition.als, altitudeUnit, geoidSeparation, time, gpsPositionningOK)
                 MyGpsPosition.als = Math.Round(MyGpsPosition.als, 2)
-                ' Southern and western positions are stored as negative values.
+                ' Southern and western positions are stored as negative values. A sentence the
+                ' decoder rejects leaves the last values, which keep their sign.
                 If NS = "S" Then
-                    lat1 = -lat1
+                    lat1 = -Math.Abs(lat1)
                 End If
                 If WO = "W" Then
-                    lon1 = -lon1
+                    lon1 = -Math.Abs(lon1)
                 End If
                 MyGpsPosition.lat = lat1
                 MyGpsPosition.lon = lon1

@@ -118,6 +118,7 @@ Partial Public Class Main
         Else
             PROBE.Tag = _monitEM.probeName
             PROBE.Text = _monitEM.probeName
+            PROBE.Enabled = True
             ButtonProbeCalib.Enabled = True
         End If
         monitEMprobe = New probeMonitEM(_monitEM.getProbeDetail)

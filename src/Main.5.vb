@@ -265,7 +265,7 @@ Partial Public Class Main
                 End If
             Case "CheckBoxBatteryAlarm"
                 A_BATTERY.Enabled = sender.checked
-                If A_BATTERY.Text = "0" Then
+                If A_BATTERY.Text = "0" And sender.checked = True Then
                     A_BATTERY.Text = 60
                 End If
             Case L_SOUND.Name
@@ -309,11 +309,12 @@ Partial Public Class Main
 
 
     Private Sub DebugToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DebugToolStripMenuItem.Click
-        ' Polling is paused while the modal log window is open.
+        ' Polling is paused while the modal log window is open, and resumes unless Timer offline
+        ' has stopped it (Tag 0).
         Timer1.Stop()
         log.TextBox1.Text = _monitEM.log
         log.ShowDialog()
-        Timer1.Start()
+        If TimerOfflineToolStripMenuItem.Tag <> 0 Then Timer1.Start()
     End Sub
 
     Private Sub TimerOfflineToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerOfflineToolStripMenuItem.Click

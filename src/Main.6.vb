@@ -462,14 +462,15 @@ Partial Public Class Main
         ' The two three-line fans start at (200,27) and (200,70), fixed pixel positions in the
         ' group box. They are drawn only for WP05 probes or double probes.
         If _monitEM.probeName.Contains("WP05") Or _monitEM.isDobleProbe Then
-            g.DrawLine(New Pen(Color.Black, 1), 200, 27, 230, 43)
-            g.DrawLine(New Pen(Color.Black, 1), 200, 27, 230, 28)
-            g.DrawLine(New Pen(Color.Black, 1), 200, 27, 230, 15)
+            g.DrawLine(Pens.Black, 200, 27, 230, 43)
+            g.DrawLine(Pens.Black, 200, 27, 230, 28)
+            g.DrawLine(Pens.Black, 200, 27, 230, 15)
 
-            g.DrawLine(New Pen(Color.Black, 1), 200, 70, 230, 85)
-            g.DrawLine(New Pen(Color.Black, 1), 200, 70, 230, 72)
-            g.DrawLine(New Pen(Color.Black, 1), 200, 70, 230, 58)
+            g.DrawLine(Pens.Black, 200, 70, 230, 85)
+            g.DrawLine(Pens.Black, 200, 70, 230, 72)
+            g.DrawLine(Pens.Black, 200, 70, 230, 58)
         End If
+        g.Dispose()
     End Sub
 
     Private Sub T_MEMORY_SelectedIndexChanged(sender As Object, e As EventArgs) Handles T_MEMORY.SelectedIndexChanged
@@ -581,8 +582,10 @@ Partial Public Class Main
                 Timer1.Start()
             End If
         Catch ex As Exception
-            ' Failures are only written to the console. The user sees no message.
+            ' A failure is written to the console and told to the user, and polling goes on.
             Console.WriteLine(If(ex.InnerException, ex).ToString)
+            MsgBox(My.Resources.connectionWithMonitEMLabHasNotBeenSuccesfull)
+            Timer1.Start()
         End Try
     End Sub
 

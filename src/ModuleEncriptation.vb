@@ -42,8 +42,8 @@ Module ModuleEncriptation
             Dim dataByte(InputString.Length - 1) As Byte
             dataByte = Encoding.Default.GetBytes(InputString)
 
-            ' Write the encrypted data to the output file.
-            objCryptoStream.Write(dataByte, 0, InputString.Length)
+            ' Write the encrypted data to the output file, every byte of the encoded text.
+            objCryptoStream.Write(dataByte, 0, dataByte.Length)
 
             ' Close the crypto stream.
             objCryptoStream.Close()
@@ -80,8 +80,9 @@ Module ModuleEncriptation
             ' Write the encrypted data to the output file.
             objCryptoStream.Write(dataByte, 0, dataByte.Length)
 
-            ' Close the crypto stream.
+            ' Close the crypto stream and the input file.
             objCryptoStream.Close()
+            objFileStreamRead.Close()
         End With
 
     End Sub
@@ -100,14 +101,11 @@ Module ModuleEncriptation
             Dim objDESDecrypt As ICryptoTransform = .CreateDecryptor
             Dim objCryptoStream As New CryptoStream(objFileStreamRead, objDESDecrypt, CryptoStreamMode.Read)
 
-            ' Create a stream writer for the output file.
-            Dim objWriter As New StreamWriter(sOutputFilename)
+            ' Create a file stream for the output file.
+            Dim objWriter As New FileStream(sOutputFilename, FileMode.Create, FileAccess.Write)
 
-            ' Read all of the data from the decryptor.
-            Dim strData As String = New StreamReader(objCryptoStream).ReadToEnd
-
-            ' Write the decrypted data to the output file.
-            objWriter.Write(strData)
+            ' Copy the decrypted bytes to the output file as they are.
+            objCryptoStream.CopyTo(objWriter)
             objWriter.Flush()
             objWriter.Close()
 

@@ -83,9 +83,10 @@ Public Class TelnetClient
                 _stream.Write(_sendbuffer, 0, _sendbuffer.Length)
                 Thread.Sleep(1000)
                 response = ReadExisting()
-                ' This tests _readbuffer, not response. ReadExisting clears the buffer only when
-                ' new data arrives, so with no reply the bytes from the earlier read are tested.
-                If _readbuffer(0) = &H0 And _readbuffer(5) = &H7 Then
+                ' This tests _readbuffer, which ReadExisting clears only when new data arrives, so
+                ' it is tested only when this probe got a reply.
+                If response <> "" And _readbuffer(0) = &H0 And _readbuffer(5) = &H7 Then
+                    _connected = True
                     Return communicatorClient.connectionState.OK_MODBUS
                 Else
                     Return communicatorClient.connectionState.BadResponse
@@ -181,11 +182,11 @@ Public Class TelnetClient
                 Dim startDate As DateTime = Now.AddMilliseconds(1500)
                 While Now < startDate
                     If result.AsyncWaitHandle.WaitOne(1, False) Then
-                        _connected = True
                         ' If the attempt completed with an error, GetStream throws and the outer
-                        ' Catch returns NotAccepted.
+                        ' Catch returns NotAccepted, with the link still marked closed.
                         _stream = _client.GetStream
                         _client.EndConnect(result)
+                        _connected = True
                         Return communicatorClient.connectionState.OK
                     End If
                     Application.DoEvents()
@@ -197,6 +198,8 @@ Public Class TelnetClient
                 success.Close()
             End Try
         Catch ex As Exception
+            ' A client whose attempt failed is closed.
+            If _client IsNot Nothing Then _client.Close()
             Return communicatorClient.connectionState.NotAccepted
         End Try
 

@@ -65,6 +65,7 @@ Public Class FirmwareUpdate
                 ' same abort sequence at each step.
                 Main._monitEM.writeCommand("FIRMWARE_FILE+C", 1000, "", False, "", True)
                 Main._monitEM.writeCommand("FIRMWARE_FILE+E", 1000, "", False, "", True)
+                mysr.Close()
                 Exit Sub
             End If
             ' The data follows its length announcement and gets a longer wait of 8000, since the
@@ -73,9 +74,11 @@ Public Class FirmwareUpdate
                 TextBoxLog.AppendText(My.Resources.ErrorUploadingFile & " " & Environment.NewLine)
                 Main._monitEM.writeCommand("FIRMWARE_FILE+C", 1000, "", False, "", True)
                 Main._monitEM.writeCommand("FIRMWARE_FILE+E", 1000, "", False, "", True)
+                mysr.Close()
                 Exit Sub
             End If
         End While
+        mysr.Close()
         'File uploaded, Check file
         TextBoxLog.AppendText(Environment.NewLine & My.Resources.FileUploadedCheckingFile & Environment.NewLine)
         ' Checking the file gets by far the longest wait of any command (100 * 1000).

@@ -35,7 +35,7 @@ Public Class log
 
         InitializeComponent()
         ' Assigning a WithEvents field rewires the Handles Timer1.Tick handler to this new timer.
-        Timer1 = New Timer
+        Timer1 = New Timer(components)
         ' 100 ms gives about ten reads per second.
         Timer1.Interval = 100
         Timer1.Start()

@@ -199,7 +199,7 @@ Public Class monitEM
     End Property
     ''' <summary>
     ''' The minor version is characters 2 and 3 after the trailing letter is dropped, so "2v22b"
-    ''' gives 22. The text needs at least four characters.
+    ''' gives 22; a single minor digit, as in "2v5", gives 5.
     ''' </summary>
     Public ReadOnly Property firmwareMinorNumerique As Integer
         Get
@@ -208,7 +208,7 @@ Public Class monitEM
             If Not Char.IsDigit(SW.Chars(SW.Length - 1)) Then
                 currentSW = currentSW.Remove(SW.Length - 1, 1)
             End If
-            Return CInt(currentSW.Substring(2, 2))
+            Return CInt(Mid(currentSW, 3, 2))
 
         End Get
     End Property
@@ -763,7 +763,7 @@ Public Class monitEM
     Public Function LaunchServerConnection()
         ' Runs the server connection test as a state machine on complete. Each step waits for a
         ' marker in the modem trace, and 99 means failed. Reaching 99 does not stop the loop. It
-        ' only ends on HTTP_CONNECTION_END, or on SERIAL_ACK for lab units.
+        ' only ends on HTTP_CONNECTION_END, on SERIAL_ACK for lab units, or after 30 s of silence.
         Dim complete As Object = 0
         Dim lastPos As Long
         Dim CREGOCount As Object = 0
@@ -791,10 +791,12 @@ Public Class monitEM
         Dim lastActivity As DateTime = Now
         While 1
             If port.BytesToRead > 0 Then lastActivity = Now
-            ' Thirty seconds without incoming bytes marks the test as failed, but the loop keeps
-            ' waiting for the end marker.
+            ' Thirty seconds without incoming bytes marks the test as failed and ends it, as the end
+            ' marker will not come.
             If lastActivity.AddSeconds(30) < Now() Then
                 complete = 99
+                Me.log = Me.log & log
+                Exit While
             End If
             log = log & port.ReadExisting()
             wait(100)
@@ -1574,7 +1576,7 @@ Public Class monitEM
                 If probeInfo.version < 2 Then
 
 
-                    ' With too few values the index throws and the catch returns OK without
+                    ' With too few values the index throws and the catch returns NOK without
                     ' sending anything.
                     Try
                         value = value.Replace(vbCrLf, vbTab) 'to remove version 2.9.0.2
@@ -1586,7 +1588,7 @@ Public Class monitEM
 
                     Catch ex As Exception
                         'old string Auto
-                        Return responseValue.OK
+                        Return responseValue.NOK
                     End Try
                 Else
                     Try
@@ -1604,7 +1606,7 @@ Public Class monitEM
 
                     Catch ex As Exception
                         'old string Auto
-                        Return responseValue.OK
+                        Return responseValue.NOK
                     End Try
                 End If
 

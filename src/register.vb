@@ -36,6 +36,7 @@ Public Class register
             ' GetValueNames.
             i = i + 1
         Next
+        listOfProbe.Close()
 
         Return listOfString
 

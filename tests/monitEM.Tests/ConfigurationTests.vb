@@ -114,6 +114,7 @@ Public Class ConfigurationTests
                  Dim said As New List(Of String)
                  AnswerMessages(DialogResult.OK, said)
                  WhenShown(Of DialogSerialPort)(Sub(dialog)
+                                                    Assert.False(dialog.GroupBoxParameter.Enabled)
                                                     dialog.CheckBoxSerial.Checked = True
                                                     dialog.TextBoxPortNumber.Text = ""
                                                     dialog.OK_Button.PerformClick()
@@ -129,6 +130,14 @@ Public Class ConfigurationTests
                  Assert.True(App.Settings.portSerialActivated)
                  Assert.Equal("9", unit.Config("SP_BAUDRATE"))
                  Assert.Equal("1", unit.Config("SP_MODE"))
+                 ' With no rate chosen, 19200 is saved and written.
+                 WhenShown(Of DialogSerialPort)(Sub(dialog)
+                                                    dialog.ComboBoxBaudrate.SelectedIndex = -1
+                                                    dialog.OK_Button.PerformClick()
+                                                End Sub)
+                 main.PortToolStripMenuItem.PerformClick()
+                 Assert.Equal(19200, App.Settings.portBaudrate)
+                 Assert.Equal("5", unit.Config("SP_BAUDRATE"))
                  App.Settings.portSerialActivated = False
                  App.Settings.portNumber = ""
              End Sub)

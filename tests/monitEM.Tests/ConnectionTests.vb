@@ -36,6 +36,9 @@ Public Class ConnectionTests
                  Dim said As New List(Of String)
                  AnswerMessages(DialogResult.OK, said)
                  WhenShown(Of DialogMonitEMLabIP)(Sub(dialog)
+                                                      dialog.TextBoxPort.Text = ""
+                                                      dialog.TextBoxMonitEMIP.Text = "127.0.0.1"
+                                                      dialog.ButtonConnect.PerformClick()
                                                       dialog.TextBoxPort.Text = port.ToString
                                                       dialog.TextBoxMonitEMIP.Text = "127.0.0"
                                                       dialog.ButtonConnect.PerformClick()
@@ -43,10 +46,18 @@ Public Class ConnectionTests
                                                       dialog.ButtonConnect.PerformClick()
                                                   End Sub)
                  main.ConnectThroughEthernetToolStripMenuItem.PerformClick()
-                 Assert.Equal({App.Resources.PleaseVerifyTheIPAddressItDoesNotSeemToBeValid}, said)
+                 Assert.Equal({App.Resources.PleaseVerifyTheIPAddressItDoesNotSeemToBeValid, App.Resources.PleaseVerifyTheIPAddressItDoesNotSeemToBeValid}, said)
                  Assert.Equal("127.0.0.1", App.Settings.lastIPMonitEMLab)
                  Assert.Equal(App.Resources.MonitemConnected & " IP: 127.0.0.1:" & port, main.ToolStripStatusLabel1.Text)
                  Assert.True(WaitFor(Function() main.LabelFieldValueTotal.Text <> ""))
+                 ' A refused attempt leaves the link closed.
+                 Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+                 free.Start()
+                 Dim closedPort = CType(free.LocalEndpoint, Net.IPEndPoint).Port
+                 free.Stop()
+                 Dim refused As New TelnetClient
+                 Assert.Equal(communicatorClient.connectionState.NotAccepted, refused.Open("127.0.0.1:" & closedPort))
+                 Assert.False(refused.IsOpen)
              End Sub)
     End Sub
 
@@ -59,6 +70,9 @@ Public Class ConnectionTests
                  dialog.Show()
                  dialog.CheckBoxAutoSearch.Checked = False
                  dialog.TextBoxIP1.Text = "127" : dialog.TextBoxIP2.Text = "0" : dialog.TextBoxIP3.Text = "0"
+                 ' A zero octet stays as typed when the box is left.
+                 dialog.TextBoxIP3.GetType.GetMethod("OnValidating", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog.TextBoxIP3, {New ComponentModel.CancelEventArgs})
+                 Assert.Equal("0", dialog.TextBoxIP3.Text)
                  dialog.TextBoxPort.Text = port.ToString
                  dialog.OK_Button.PerformClick()
                  Assert.True(WaitFor(Function() dialog.OK_Button.Enabled, 60))
@@ -87,6 +101,12 @@ Public Class ConnectionTests
                  App.Settings.ConnectEthernetAtStartup = False
                  Assert.Equal("MODE+N", unit.Received.Last)
                  Assert.Equal({App.Resources.FirmwareOutdated & Environment.NewLine & App.Resources.IfNotSoftwareClose}, said)
+             End Sub)
+        ' A minor version of one digit, and no question.
+        StartUnit(port, "--firmware", "2v5")
+        OnUi(Sub()
+                 Dim main = ConnectedMain(port)
+                 Assert.True(WaitFor(Function() main.LabelFieldValueTotal.Text <> ""))
              End Sub)
     End Sub
 

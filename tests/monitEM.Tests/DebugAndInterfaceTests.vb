@@ -88,10 +88,16 @@ Public Class DebugAndInterfaceTests
     Public Sub EncryptionRoundTripKeepsTheWholeText()
         Dim folder = Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(folder)
-        Dim text = String.Join(vbCrLf, Enumerable.Range(1, 200).Select(Function(i) "Send GET_SAMPLE " & i))
+        Dim text = String.Join(vbCrLf, Enumerable.Range(1, 200).Select(Function(i) "Send GET_SAMPLE " & i)) & vbCrLf & "TEMP,23.4ºC"
         EncryptString(text, Path.Combine(folder, "a"))
         DecryptFile(Path.Combine(folder, "a"), Path.Combine(folder, "b"))
         Assert.Equal(text, File.ReadAllText(Path.Combine(folder, "b")))
+        ' Bytes that are no text in the reader's encoding come back as they were.
+        Dim bytes As Byte() = {&H32, &H33, &HBA, &H43}
+        File.WriteAllBytes(Path.Combine(folder, "c"), bytes)
+        EncryptFile(Path.Combine(folder, "c"), Path.Combine(folder, "d"))
+        DecryptFile(Path.Combine(folder, "d"), Path.Combine(folder, "e"))
+        Assert.Equal(bytes, File.ReadAllBytes(Path.Combine(folder, "e")))
     End Sub
 
     <Fact>
@@ -138,10 +144,11 @@ Public Class DebugAndInterfaceTests
                  view.chartAddTemporalPoint(5, 7)
                  Assert.Equal(7, view.Chart1.Series(1).Points.Last.YValues(0))
                  For i = 1 To 400
-                     view.chartAddTemporalPoint(1)
+                     view.chartAddTemporalPoint(1, Double.MinValue, 1)
                  Next
                  Assert.Equal(360, view.Chart1.Series(0).Points.Count)
                  Assert.Equal(360, view.Chart1.Series(1).Points.Count)
+                 Assert.Equal(360, view.Chart1.Series(2).Points.Count)
                  ' The points that left the window left the running sum too: the last 360 are all 1.
                  Assert.Equal(1, view.Chart1.Series(1).Points.Last.YValues(0), 6)
              End Sub)

@@ -41,6 +41,7 @@ Public Class ToolsTests
         unit.Files("MAPEM")(0) = "2026/12/15,08:00:00," & unit.GpsLine.Replace(";", ",")
         Dim log = TempFile("log.txt"), empty = TempFile("none.txt"), mapem = TempFile("mapem.txt")
         File.WriteAllText(log, "an older log" & vbCrLf)
+        File.WriteAllText(mapem, "an older download" & vbCrLf)
         OnUi(Sub()
                  Dim main = ConnectedMain(port)
                  Dim said As New List(Of String)
@@ -62,6 +63,7 @@ Public Class ToolsTests
              End Sub)
         Assert.Equal("2026/12/15 08:00:00 power on" & vbCrLf, File.ReadAllText(log))
         Assert.False(File.Exists(empty))
+        Assert.StartsWith(App.Resources.BravevikMonitEMData, File.ReadAllText(mapem))
         Assert.Contains(",GPGGA,gps_time,lat,N/S,lon,E/O,", File.ReadAllText(mapem))
         Assert.EndsWith(unit.Files("MAPEM")(0), File.ReadAllText(mapem))
     End Sub
@@ -73,12 +75,20 @@ Public Class ToolsTests
         OnUi(Sub()
                  Dim main = ConnectedMain(port)
                  Dim said As New List(Of String)
+                 Dim shown As String = ""
                  AnswerMessages(DialogResult.OK, said)
                  WhenShown(Of GPSPosition)(Sub(dialog)
                                                Dim save As New Windows.Forms.Timer With {.Interval = 200}
+                                               Dim fixAt = DateTime.MaxValue
                                                AddHandler dialog.FormClosed, Sub() save.Dispose()
                                                AddHandler save.Tick, Sub()
-                                                                         If dialog.ButtonLaunch.Enabled Then save.Stop() : dialog.ButtonLaunch.PerformClick()
+                                                                         If Not dialog.ButtonLaunch.Enabled Then Return
+                                                                         ' The fix is lost for three seconds (no-fix sentences), then back.
+                                                                         If fixAt = DateTime.MaxValue Then fixAt = DateTime.Now : unit.MapemSince = DateTime.Now
+                                                                         If DateTime.Now < fixAt.AddSeconds(4.5) Then Return
+                                                                         save.Stop()
+                                                                         shown = dialog.TextBoxMapem.Text
+                                                                         dialog.ButtonLaunch.PerformClick()
                                                                      End Sub
                                                save.Start()
                                                dialog.ButtonLaunch.PerformClick()
@@ -87,14 +97,17 @@ Public Class ToolsTests
                  Assert.True(WaitFor(Function() unit.Received.Contains("WRITE_LOG+GPS,-33.2500000,-70.5000000,512.3"), 30))
                  Assert.True(WaitFor(Function() unit.Config("CMOD") = "S"))
                  Assert.Equal({"Are you sure?", "GPS position has been saved to the MoniteM"}, said)
+                 Assert.Contains("GPS:-33.25;-70.5;", shown)
+                 Assert.DoesNotContain("GPS:33.25", shown)
              End Sub)
         Assert.Contains("MODE+M", unit.Received)
     End Sub
 
     ''' <summary>Runs the communication test from its dialog and returns what the dialog told.</summary>
-    Private Shared Function CommunicationTestLog(main As Main) As String
+    Private Shared Function CommunicationTestLog(main As Main, Optional silentUnit As MonitEMUnit.Unit = Nothing) As String
         Dim log As String = ""
         WhenShown(Of Testcommunication)(Sub(dialog)
+                                            If silentUnit IsNot Nothing Then silentUnit.BootUntil = DateTime.MaxValue
                                             dialog.Button1.PerformClick()
                                             log = dialog.TextBoxLogCommunication.Text
                                             dialog.OK_Button.PerformClick()
@@ -135,6 +148,10 @@ Public Class ToolsTests
                           Assert.Single(Text.RegularExpressions.Regex.Matches(log, App.Resources.ErrorMonitEMLabisNotConnected))
                           Assert.Single(said)
                           Assert.StartsWith("Connection has not been succesfull", said(0))
+                          ' A unit that falls silent fails the test after 30 s.
+                          log = CommunicationTestLog(main, unit)
+                          Assert.Equal(App.Resources.launchingCommunication & Environment.NewLine, log)
+                          Assert.Equal(2, said.Count)
                       End Sub)
     End Sub
 
@@ -174,6 +191,9 @@ Public Class ToolsTests
                                                     WaitFor(Function() dialog.TextBoxCalibration.Text <> "")
                                                     table = dialog.TextBoxCalibration.Text
                                                     dialog.ButtonWrite.PerformClick()
+                                                    ' A table short of values is not sent.
+                                                    dialog.TextBoxCalibration.Text = table.Substring(0, 20)
+                                                    dialog.ButtonWrite.PerformClick()
                                                     dialog.ButtonClose.PerformClick()
                                                 End Sub)
                  main.ButtonProbeCalib.PerformClick()
@@ -181,7 +201,7 @@ Public Class ToolsTests
                  Dim rows = table.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
                  Assert.Equal(12, rows.Length)
                  Assert.Equal("1.01" & vbTab & "1.07" & vbTab & "1.13", rows(0))
-                 Assert.Equal({"Calibration has been written to the probe"}, said)
+                 Assert.Equal({"Calibration has been written to the probe", "Calibration has not been written. Please try again."}, said)
              End Sub)
         Assert.Equal(original, unit.Calibration)
         Assert.Contains("WRITE_PROBE_CALIB+" & original, unit.Received)
