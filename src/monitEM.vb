@@ -1614,8 +1614,13 @@ Public Class monitEM
                 value = value.Replace(" ", vbTab)
                 value = value.Replace(vbCrLf, vbTab)
                 param = value.Split(vbTab)
-                ' Two rows p0 p1 p2 and p3 p4 p5 become p0,p3,p1,p4,p2,p5.
-                value = param(0) & "," & param(3) & "," & param(1) & "," & param(4) & "," & param(2) & "," & param(5)
+                ' Two rows p0 p1 p2 and p3 p4 p5 become p0,p3,p1,p4,p2,p5. With too few values the
+                ' index throws and NOK is returned without sending anything, as for type 5.
+                Try
+                    value = param(0) & "," & param(3) & "," & param(1) & "," & param(4) & "," & param(2) & "," & param(5)
+                Catch ex As Exception
+                    Return responseValue.NOK
+                End Try
             Case 3, 4, 6, 9, 11, 13, 14 'FAST
                 value = value.Replace(" ", vbTab)
                 value = value.Replace(vbCrLf, vbTab)
@@ -1625,18 +1630,23 @@ Public Class monitEM
                 param = value.Split(vbTab)
                 ' Before version 3 the first 36 values are sent in typed order, ending with a
                 ' comma. From version 3 the first 63 values are sent with the final comma trimmed.
-                If probeInfo.version < 3 Then
-                    value = ""
-                    For i = 0 To 35
-                        value = value & param(i) & ","
-                    Next
-                Else
-                    value = ""
-                    For i = 0 To 62
-                        value = value & param(i) & ","
-                    Next
-                    value = value.Trim(",")
-                End If
+                ' Too few values give NOK, as above.
+                Try
+                    If probeInfo.version < 3 Then
+                        value = ""
+                        For i = 0 To 35
+                            value = value & param(i) & ","
+                        Next
+                    Else
+                        value = ""
+                        For i = 0 To 62
+                            value = value & param(i) & ","
+                        Next
+                        value = value.Trim(",")
+                    End If
+                Catch ex As Exception
+                    Return responseValue.NOK
+                End Try
             ' Unknown probe types are sent with the text unchanged.
             Case Else
                 'probe data unknow

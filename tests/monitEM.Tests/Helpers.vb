@@ -175,12 +175,15 @@ Public Module Helpers
         form.GetType.GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {New KeyEventArgs(keys)})
     End Sub
 
-    ''' <summary>Runs action once on the first visible form of type T, from inside its modal loop.</summary>
-    Public Sub WhenShown(Of T As Form)(action As Action(Of T))
+    ''' <summary>
+    ''' Runs action once on the first visible form of type T for which ready holds (if given), from
+    ''' inside its modal loop.
+    ''' </summary>
+    Public Sub WhenShown(Of T As Form)(action As Action(Of T), Optional ready As Func(Of T, Boolean) = Nothing)
         Dim timer As New Windows.Forms.Timer With {.Interval = 100}
         timers.Add(timer)
         AddHandler timer.Tick, Sub()
-                                   Dim f = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
+                                   Dim f = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible AndAlso (ready Is Nothing OrElse ready(x)))
                                    If f IsNot Nothing Then
                                        timer.Stop()
                                        action(f)

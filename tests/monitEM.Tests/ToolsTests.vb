@@ -188,14 +188,13 @@ Public Class ToolsTests
                  AnswerMessages(DialogResult.OK, said)
                  Dim table As String = ""
                  WhenShown(Of ProbeCalibration)(Sub(dialog)
-                                                    WaitFor(Function() dialog.TextBoxCalibration.Text <> "")
                                                     table = dialog.TextBoxCalibration.Text
                                                     dialog.ButtonWrite.PerformClick()
                                                     ' A table short of values is not sent.
                                                     dialog.TextBoxCalibration.Text = table.Substring(0, 20)
                                                     dialog.ButtonWrite.PerformClick()
                                                     dialog.ButtonClose.PerformClick()
-                                                End Sub)
+                                                End Sub, Function(dialog) dialog.TextBoxCalibration.Text <> "")
                  main.ButtonProbeCalib.PerformClick()
                  ' Two blocks of six rows; the first row holds values 1, 7 and 13 of the unit's list.
                  Dim rows = table.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
@@ -205,5 +204,21 @@ Public Class ToolsTests
              End Sub)
         Assert.Equal(original, unit.Calibration)
         Assert.Contains("WRITE_PROBE_CALIB+" & original, unit.Received)
+        ' The same for a fast probe (type 9), whose table is one list.
+        unit = StartUnit(port)
+        OnUi(Sub()
+                 Dim main = ConnectedMain(port)
+                 PressKeys(main, Keys.Control Or Keys.Alt Or Keys.D)
+                 Dim said As New List(Of String)
+                 AnswerMessages(DialogResult.OK, said)
+                 WhenShown(Of ProbeCalibration)(Sub(dialog)
+                                                    dialog.TextBoxCalibration.Text = "1.01" & vbTab & "1.02"
+                                                    dialog.ButtonWrite.PerformClick()
+                                                    dialog.ButtonClose.PerformClick()
+                                                End Sub, Function(dialog) dialog.TextBoxCalibration.Text <> "")
+                 main.ButtonProbeCalib.PerformClick()
+                 Assert.Equal({"Calibration has not been written. Please try again."}, said)
+             End Sub)
+        Assert.DoesNotContain(unit.Received, Function(c) c.StartsWith("WRITE_PROBE_CALIB"))
     End Sub
 End Class
