@@ -39,8 +39,8 @@ Public Class DialogEthernetPort
 
     Private Sub DialogSerialPort_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         CheckBoxSerial.Checked = My.Settings.portEthernetActivated
-        ' Setting Checked to its current value raises no CheckedChanged, so the group follows here.
-        GroupBoxParameter.Enabled = CheckBoxSerial.Checked
+        ' Setting Checked to its current value raises no CheckedChanged, so the handler is called.
+        CheckBoxSerial_CheckedChanged(Nothing, Nothing)
         TextBoxPortNumber.Text = My.Settings.portEthernetPort
         TextBoxIP.Text = My.Settings.portEthernetIP
     End Sub
