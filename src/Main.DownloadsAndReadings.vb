@@ -44,7 +44,7 @@ Partial Public Class Main
                     versonHead = versonHead & My.Resources._Date & " " & Now.ToString & Environment.NewLine
                     versonHead = versonHead & My.Resources.MonitEMSerial & " " & _monitEM.getSerial & Environment.NewLine
                     ' Type 1 is the integrated probe, which has no separate probe serial.
-                    If _monitEM.type <> 1 Then ' integrated probe (1)
+                    If _monitEM.type <> monitEM.typeMonitEMSmall Then ' integrated probe (1)
                         versonHead = versonHead & My.Resources.ProbeSerial & " " & _monitEM.probeName & Environment.NewLine
                     Else
                         versonHead = versonHead & My.Resources.ProbeIntegrated & Environment.NewLine
@@ -54,7 +54,7 @@ Partial Public Class Main
                     ' E+H probes get a blank line instead of a units line, so the header has the
                     ' same number of lines. Their units are given by the Limit column described
                     ' below.
-                    If monitEMprobe.type = 5 Then ' E+H (5)
+                    If monitEMprobe.type = probeMonitEM.WP50 Then ' E+H (5)
                         versonHead = versonHead & Environment.NewLine
                     Else
                         versonHead = versonHead & My.Resources.Units & " " & monitEMprobe.units & Environment.NewLine
@@ -71,7 +71,7 @@ Partial Public Class Main
                             versonHead = versonHead & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.Value & "probe1 avg max," & My.Resources.Value & "probe2 avg max"
                         End If
                     Else 'without doble probe
-                        If monitEMprobe.type = 5 Then
+                        If monitEMprobe.type = probeMonitEM.WP50 Then
                             If _monitEM.firmwareNumerique >= 2.28 Then
                                 versonHead = versonHead & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.Value & " E avg max," & My.Resources.Value & " H avg max," & My.Resources.Value & " E inst max," & My.Resources.Value & " H inst max, Limit  0=workers (units in %) 1=public (units in %)   2=none (units in V/m and uT)"
                             Else
@@ -133,7 +133,7 @@ Partial Public Class Main
                     versonHead = My.Resources.BravevikMonitEMData & Environment.NewLine
                     versonHead = versonHead & My.Resources._Date & " " & Now.ToString & Environment.NewLine
                     versonHead = versonHead & My.Resources.MonitEMSerial & " " & _monitEM.getSerial & Environment.NewLine
-                    If _monitEM.type <> 1 Then ' integrated probe (1)
+                    If _monitEM.type <> monitEM.typeMonitEMSmall Then ' integrated probe (1)
                         versonHead = versonHead & My.Resources.ProbeSerial & " " & _monitEM.probeName & Environment.NewLine
                     Else
                         versonHead = versonHead & My.Resources.ProbeIntegrated & Environment.NewLine
@@ -141,7 +141,7 @@ Partial Public Class Main
                     versonHead = versonHead & My.Resources.Frequencies & ": " & monitEMprobe.frequencies & Environment.NewLine
                     versonHead = versonHead & My.Resources.Units & " " & monitEMprobe.units & Environment.NewLine
                     ' A second value column is added for a double probe and also for an E+H probe.
-                    If _monitEM.isDobleProbe Or monitEMprobe.type = 5 Then ' 2 probes
+                    If _monitEM.isDobleProbe Or monitEMprobe.type = probeMonitEM.WP50 Then ' 2 probes
                         If _monitEM.isDobleProbe Then
                             versonHead = versonHead & My.Resources.Frequencies & "2: " & monitEMprobe2.frequencies & Environment.NewLine
                             versonHead = versonHead & My.Resources.Units & "2: " & monitEMprobe2.units & Environment.NewLine
@@ -258,13 +258,13 @@ Partial Public Class Main
             LabelBattery.Visible = True
             CheckBoxBatteryAlarm.Visible = True
             ' The battery alarm limit shows only in Advanced and Debug mode, as updateUIMode sets.
-            LabelLimitBattery.Visible = mode <> 0
-            A_BATTERY.Visible = mode <> 0
-            Label_per_battery.Visible = mode <> 0
+            LabelLimitBattery.Visible = mode <> UI.normal
+            A_BATTERY.Visible = mode <> UI.normal
+            Label_per_battery.Visible = mode <> UI.normal
             LabelPanelSolarValue.Visible = True
             LabelPanelSolar.Visible = True
-            ' Supply values 1 and 3 are the external supply, shown as an empty bar.
-            If (_monitEM.supply = 3) Or (_monitEM.supply = 1) Then
+            ' The DC and USB supplies are external, shown as an empty bar.
+            If (_monitEM.supply = monitEM.supplyType.supplyDC) Or (_monitEM.supply = monitEM.supplyType.supplyUSB) Then
                 'externe
                 ProgressBarBattery.Value = 0
             Else

@@ -104,10 +104,10 @@ Partial Public Class Main
         TIME.Text = d
         Dim p As String
         p = _monitEM.probeName
-        ' A "?" in the probe name means no probe reading. On USB supply (1) the box is left blank,
+        ' A "?" in the probe name means no probe reading. On USB supply the box is left blank,
         ' otherwise it shows the not-connected text. ButtonProbeCalib is enabled only when a name
         ' was read.
-        If p.Contains("?") And _monitEM.supply = 1 Then
+        If p.Contains("?") And _monitEM.supply = monitEM.supplyType.supplyUSB Then
             PROBE.Tag = ""
             PROBE.Text = PROBE.Tag
             PROBE.Enabled = False
@@ -149,17 +149,17 @@ Partial Public Class Main
         End If
 
         Select Case monitEMprobe.type
-            Case 5
+            Case probeMonitEM.WP50
                 If monitEMprobe.version < 2 Then
                     NoneToolStripMenuItem.Visible = False
                 Else
                     NoneToolStripMenuItem.Visible = True
                 End If
 
-                ' For probe type 5, limit 2 shows V/m and uT, limit 0 selects Workers and any
-                ' other value selects General. Both non-2 cases show the second level in %E and
+                ' For the WP50 probe, limitNone shows V/m and uT, limitWorker selects Workers and any
+                ' other value selects General. Both other cases show the second level in %E and
                 ' %H.
-                If _monitEM.getLimit = 2 Then
+                If _monitEM.getLimit = monitEM.limitNone Then
                     NoneToolStripMenuItem.Checked = True
                     GeneralToolStripMenuItem.Checked = False
                     WorkersToolStripMenuItem.Checked = False
@@ -170,7 +170,7 @@ Partial Public Class Main
                     A_LEVEL2.Visible = True
                 Else
 
-                    If _monitEM.getLimit = 0 Then
+                    If _monitEM.getLimit = monitEM.limitWorker Then
                         NoneToolStripMenuItem.Checked = False
                         GeneralToolStripMenuItem.Checked = False
                         WorkersToolStripMenuItem.Checked = True
@@ -214,7 +214,7 @@ Partial Public Class Main
             LabelUnitAlarmFast.Visible = False
 
         End If
-        If _monitEM.type = 1 Then
+        If _monitEM.type = monitEM.typeMonitEMSmall Then
             Me.PROBE.Visible = False
             Me.LabelProbe.Visible = False
             ButtonProbeCalib.Enabled = True
@@ -263,7 +263,7 @@ Partial Public Class Main
         ' Sub-minute log intervals (values in seconds) exist only from firmware 2. 1 s is left out
         ' for type 5 or double probes.
         If (_monitEM.firmwareNumerique >= 2) Then ' treatment update with number
-            If _monitEM.probe.type <> 5 And Not (_monitEM.isDobleProbe) Then
+            If _monitEM.probe.type <> probeMonitEM.WP50 And Not (_monitEM.isDobleProbe) Then
                 T_MEMORY.Items.Add(New MonitEMListBoxItem("1s", 1))
             End If
             T_MEMORY.Items.Add(New MonitEMListBoxItem("2s", 2))
@@ -386,25 +386,25 @@ Partial Public Class Main
         ' Supply codes: 1 USB (shown red, field group hidden), 2 battery, 3 DC, 4 UPS, 5 hybrid, 6
         ' solar. Any other value leaves the previous label text.
         Select Case supplyValue
-            Case 1
+            Case monitEM.supplyType.supplyUSB
                 LabelSupplyValue.Text = "USB"
                 LabelSupplyValue.ForeColor = Color.Red
                 GroupBoxField.Visible = False
-            Case 2
+            Case monitEM.supplyType.supplyBattery
                 LabelSupplyValue.Text = My.Resources.Battery
-            Case 3
+            Case monitEM.supplyType.supplyDC
                 LabelSupplyValue.Text = My.Resources.DC & " " & _monitEM.getVDC & "V"
-            Case 4
+            Case monitEM.supplyType.supplyUPS
                 ' The UPS resource takes the voltage as format argument {0}, for example "12.4V".
                 LabelSupplyValue.Text = String.Format(My.Resources.UPS, _monitEM.getVDC & "V")
-            Case 6
+            Case monitEM.supplyType.supplySolar
                 LabelSupplyValue.Text = My.Resources.solar
-            Case 5
+            Case monitEM.supplyType.supplyHybrid
                 LabelSupplyValue.Text = My.Resources.hybrid
 
         End Select
         ' Only solar and hybrid supplies report the panel as connected.
-        If supplyValue = 6 Or supplyValue = 5 Then
+        If supplyValue = monitEM.supplyType.supplySolar Or supplyValue = monitEM.supplyType.supplyHybrid Then
             LabelPanelSolarValue.Text = My.Resources.connected
 
         Else
@@ -442,7 +442,7 @@ Partial Public Class Main
         CheckBoxDownload_CheckedChanged(Nothing, Nothing)
 
         ' GPS search is hidden for Lab devices and on USB supply.
-        Me.SearchGPSPostionToolStripMenuItem.Visible = Not _monitEM.IsMonitEMLab And Not _monitEM.supply = 1
+        Me.SearchGPSPostionToolStripMenuItem.Visible = Not _monitEM.IsMonitEMLab And Not _monitEM.supply = monitEM.supplyType.supplyUSB
 
 
         GroupBoxLightAndSound.Visible = _monitEM.IsMonitEMLab
@@ -496,8 +496,8 @@ Partial Public Class Main
     End Sub
 
     Private Sub Main_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
-        If e.Control = True And e.Alt = True AndAlso e.KeyCode = &H44 Then 'Stand for Ctrl+Alt+D (KeyCode, since Mono's KeyValue keeps the modifiers)
-            mode = 2
+        If e.Control = True And e.Alt = True AndAlso e.KeyCode = Keys.D Then 'Stand for Ctrl+Alt+D (KeyCode, since Mono's KeyValue keeps the modifiers)
+            mode = UI.administration
             updateUIMode()
         End If
     End Sub
@@ -528,7 +528,7 @@ Partial Public Class Main
         ' never see it.
         Me.KeyPreview = True
         Me.GroupBoxCommunication.Size = New Point(Me.GroupBoxCommunication.Size.Width, 18)
-        Me.mode = 1
+        Me.mode = UI.advanced
         updateUIMode()
         ' Commands stay disabled from load until unBlockButton runs.
         blockButton()

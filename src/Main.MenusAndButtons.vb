@@ -5,8 +5,8 @@ Imports System.Diagnostics
 Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
-    Public selectedProbe = 1
-    Public selectedField = 1
+    Public selectedProbe = Probe1
+    Public selectedField = ElectricField
     ''' <summary>
     ''' Stays -1 until one of Button1..Button3 copies its Tag in here through RangeSelection.
     ''' </summary>
@@ -72,7 +72,7 @@ Partial Public Class Main
     ' updateMode(0)
     Private Sub NormalToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles NormalToolStripMenuItem.Click
-        mode = 0
+        mode = UI.normal
         updateUIMode()
     End Sub
 
@@ -81,7 +81,7 @@ Partial Public Class Main
         ' Advanced mode needs explicit confirmation. Cancel leaves mode unchanged.
         Dim result As MsgBoxResult = MsgBox(My.Resources.warningAdvanced, MsgBoxStyle.OkCancel, My.Resources.warning)
         If result = MsgBoxResult.Ok Then
-            mode = 1
+            mode = UI.advanced
             updateUIMode()
         End If
     End Sub
@@ -94,10 +94,10 @@ Partial Public Class Main
         Me.MinimumSize = Me.MaximumSize
         Me.Size = Me.MaximumSize
 
-        ' Case 0 only hides the controls it lists. Anything shown by case 1 or 2 and not listed
+        ' The normal case only hides the controls it lists. Anything shown by the other cases and not listed
         ' there keeps its visibility.
         Select Case mode
-            Case 0
+            Case UI.normal
                 Me.ToolsToolStripMenuItem.Visible = False
                 Me.NormalToolStripMenuItem.Checked = True
                 AdvancedToolStripMenuItem.Checked = False
@@ -109,7 +109,7 @@ Partial Public Class Main
                 Label_per_battery.Visible = False
                 GroupBoxLogOptions.Visible = False
                 ButtonDownloadLog.Visible = False
-            Case 1
+            Case UI.advanced
                 Me.ToolsToolStripMenuItem.Visible = True
                 GroupBoxLogOptions.Visible = True
                 AdvancedToolStripMenuItem.Checked = True
@@ -125,7 +125,7 @@ Partial Public Class Main
                 T_WINDOWS.Visible = True
                 LabelWindowsInterval.Visible = True
                 CheckBoxLogDownload.Visible = True
-            Case 2
+            Case UI.administration
                 TextBoxLog.Visible = True
                 TextBoxLog2.Visible = True
                 Label2.Visible = True
@@ -186,7 +186,7 @@ Partial Public Class Main
         If CheckBoxMapEM.Checked Then
             LabelDataLogIntervalMapem.Visible = True
             T_MEMORY.Visible = False
-            If mode <> 0 Then LabelWindowsAveragingMapem.Visible = True
+            If mode <> UI.normal Then LabelWindowsAveragingMapem.Visible = True
             T_WINDOWS.Visible = False
         Else
             LabelDataLogIntervalMapem.Visible = False
@@ -225,7 +225,7 @@ Partial Public Class Main
     Private Sub SERIAL_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) _
         Handles SERIAL.KeyPress, PROBE.KeyPress
         ' If mode is not advanced, the serial is not editable
-        If Me.mode <> 2 Then
+        If Me.mode <> UI.administration Then
             ' Handled = True drops the keystroke, so both fields are read-only outside mode 2.
             e.Handled = True
         End If
@@ -234,11 +234,11 @@ Partial Public Class Main
     ' updateButtonDependingOnOnlineMode()
     Private Sub updateButtonDependingOnOnlineMode()
 
-        ' Decision table (supply = 1 is supply mode). Setup on and supply <> 1: Ethernet enables
+        ' Decision table (USB supply is supply mode). Setup on and no USB supply: Ethernet enables
         ' both downloads and hides the test button; any other link shows the test button and
-        ' disables the downloads. Setup on and supply = 1: all three disabled. Setup off and
-        ' supply = 1: log only. Setup off otherwise: data and log.
-        If CheckBoxDownload.Checked And _monitEM.supply <> 1 Then ' Online mode activated, batteries are ok...
+        ' disables the downloads. Setup on and USB supply: all three disabled. Setup off and
+        ' USB supply: log only. Setup off otherwise: data and log.
+        If CheckBoxDownload.Checked And _monitEM.supply <> monitEM.supplyType.supplyUSB Then ' Online mode activated, batteries are ok...
             ' If connection is through ethernet, disable download button and enable connection + data download
             If _monitEM.connectionType = communicatorClient.connectionType.Ethernet Then
                 ButtonComunicationTest.Visible = False
@@ -260,7 +260,7 @@ Partial Public Class Main
                 ButtonDownloadLog.Enabled = False
                 ButtonComunicationTest.Enabled = False
             Else
-                If (_monitEM.supply = 1) Then ' If found in supply mode
+                If (_monitEM.supply = monitEM.supplyType.supplyUSB) Then ' If found in supply mode
 
                     ' do not allow to download data values
                     ButtonDownloadData.Enabled = False

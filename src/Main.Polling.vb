@@ -127,19 +127,19 @@ Partial Public Class Main
                 TIME.Text = timeValue.ToString("yyyy/MM/dd HH:mm:ss")
             End If
 
-            ' A supply other than 1 and a readable probe name are taken as a live connection.
-            If _monitEM.supply <> 1 And _monitEM.probeName <> "" And Not _monitEM.probeName.Contains("????") Then         ' is somehow connected
+            ' A supply other than USB and a readable probe name are taken as a live connection.
+            If _monitEM.supply <> monitEM.supplyType.supplyUSB And _monitEM.probeName <> "" And Not _monitEM.probeName.Contains("????") Then         ' is somehow connected
                 Application.DoEvents()
                 Dim getSample As monitEM.responseValue
-                ' The True sample variant is requested only for firmware above 1.11 in mode 2.
-                If _monitEM.firmwareNumerique > 1.11 And mode = 2 Then
+                ' The True sample variant is requested only for firmware above 1.11 in administration mode.
+                If _monitEM.firmwareNumerique > 1.11 And mode = UI.administration Then
                     getSample = _monitEM.getSample(True)
                 Else
                     getSample = _monitEM.getSample(False)
                 End If
-                ' A zero result re-reads the device info and re-applies the WP05 channel instead
+                ' A NOK result re-reads the device info and re-applies the WP05 channel instead
                 ' of displaying anything.
-                If getSample = 0 Then
+                If getSample = monitEM.responseValue.NOK Then
                     _monitEM.getInfo()
                     fillInfoSystem()
                     If _monitEM.probeName.Contains("WP05") Then
@@ -149,11 +149,11 @@ Partial Public Class Main
                 Else
                     ' An empty lastResponse means the device did not answer. In normal mode over
                     ' USB or serial, the device is first asked to go to Setup, and Reset runs only
-                    ' if workingMode then reads back as 0.
+                    ' if workingMode then reads back as Normal.
                     If _monitEM.lastResponse = "" Then                                          'si no hi ha hagut resposta
                         If _monitEM.workingMode = monitEM.mode.normal And Not _monitEM.connectionType = communicatorClient.connectionType.Ethernet Then        'en funcionament normal, faig un reset.
                             _monitEM.workingMode = monitEM.mode.Setup
-                            If _monitEM.workingMode = 0 Then
+                            If _monitEM.workingMode = monitEM.mode.Normal Then
                                 Reset()
                                 ButtonConnect.Text = My.Resources.Connect
                             End If
@@ -163,9 +163,9 @@ Partial Public Class Main
                         End If
                     Else
                         Try
-                            If mode = 2 Then
+                            If mode = UI.administration Then
 
-                                If monitEMprobe.type = 5 And selectedField = 2 Then
+                                If monitEMprobe.type = probeMonitEM.WP50 And selectedField = MagneticField Then
                                     TextBoxLog2.Text = "X_mV: " & _monitEM.lastSample.X_mV & Environment.NewLine & "Y_mV: " & _monitEM.lastSample.Y_mV & Environment.NewLine & "Z_mV: " & _monitEM.lastSample.Z_mV & Environment.NewLine & Environment.NewLine
                                     Try
                                         TextBoxLog2.Text &= "X_noise_mV: " & _monitEM.lastSample.X_noise & Environment.NewLine & "Y_noise_mV: " & _monitEM.lastSample.Y_noise & Environment.NewLine & "Z_noise_mV: " & _monitEM.lastSample.Z_noise & Environment.NewLine
@@ -190,30 +190,30 @@ Partial Public Class Main
                             ' Type 5 probes show one field per tick. The current sample goes to
                             ' the E or H labels, selectedField flips between 1 and 2, and setCanal
                             ' switches the channel, so each field refreshes every other tick.
-                            If monitEMprobe.type = 5 Then
+                            If monitEMprobe.type = probeMonitEM.WP50 Then
                                 LowFrequencyLimitToolStripMenuItem.Visible = True
                                 LabelProbe1.Font = New Drawing.Font(LabelProbe1.Font.FontFamily, 12)
                                 LabelProbe2.Font = New Drawing.Font(LabelProbe2.Font.FontFamily, 12)
-                                ' A getLimit of 2 shows absolute units. Any other value shows
+                                ' A getLimit of limitNone shows absolute units. Any other value shows
                                 ' percent.
-                                If _monitEM.getLimit = 2 Then
+                                If _monitEM.getLimit = monitEM.limitNone Then
                                     GroupBoxFieldDobleValue.Text = My.Resources.FieldIn & " V/m " & My.Resources._and & " uT"
                                 Else
                                     GroupBoxFieldDobleValue.Text = My.Resources.FieldIn & " %"
                                 End If
                                 GroupBoxFieldDobleValue.Visible = True
-                                If selectedField = 1 Then
+                                If selectedField = ElectricField Then
                                     LabelEFieldValueX.Text = _monitEM.lastSample.X
                                     LabelEFieldValueY.Text = _monitEM.lastSample.Y
                                     LabelEFieldValueZ.Text = _monitEM.lastSample.Z
                                     LabelElectricFieldValueTotal.Text = _monitEM.lastSample.total
-                                    selectedField = 2
+                                    selectedField = MagneticField
                                 Else
                                     LabelHFieldValueX.Text = _monitEM.lastSample.X
                                     LabelHFieldValueY.Text = _monitEM.lastSample.Y
                                     LabelHFieldValueZ.Text = _monitEM.lastSample.Z
                                     LabelMagneticFieldValueTotal.Text = _monitEM.lastSample.total
-                                    selectedField = 1
+                                    selectedField = ElectricField
                                 End If
                                 _monitEM.setCanal(selectedField, selectedRange)
 
@@ -231,10 +231,10 @@ Partial Public Class Main
                                 LabelEFieldValueY.Text = _monitEM.lastSample.Y
                                 LabelEFieldValueZ.Text = _monitEM.lastSample.Z
                                 LabelElectricFieldValueTotal.Text = _monitEM.lastSample.total
-                                _monitEM.setCanal(2, -1)
-                                ' In mode 2 the second channel only feeds TextBoxLog2, and the H
+                                _monitEM.setCanal(Probe2, -1)
+                                ' In administration mode the second channel only feeds TextBoxLog2, and the H
                                 ' labels keep their previous values.
-                                If mode = 2 Then
+                                If mode = UI.administration Then
                                     If _monitEM.getSample(True) Then
                                         TextBoxLog2.Text = "X_mV: " & _monitEM.lastSample.X_mV & Environment.NewLine & "Y_mV: " & _monitEM.lastSample.Y_mV & Environment.NewLine & "Z_mV: " & _monitEM.lastSample.Z_mV & Environment.NewLine & Environment.NewLine
                                         Try
@@ -254,7 +254,7 @@ Partial Public Class Main
                                         LabelMagneticFieldValueTotal.Text = _monitEM.lastSample.total
                                     End If
                                 End If
-                                _monitEM.setCanal(1, -1)
+                                _monitEM.setCanal(Probe1, -1)
                             Else
                                 LowFrequencyLimitToolStripMenuItem.Visible = False
                                 GroupBoxFieldDobleValue.Visible = False

@@ -26,14 +26,14 @@ Partial Public Class Main
         ' under the keys A_LEVEL1 and A_LEVEL2, not A_LEVEL.
         If CheckBoxLevelAlarm.Checked <> CheckBoxLevelAlarm.Tag And Not CheckBoxLevelAlarm.Checked Then
 
-            If probe.type = 5 Then
+            If probe.type = probeMonitEM.WP50 Then
                 _monitEM.update("A_LEVEL1", "0")
                 _monitEM.update("A_LEVEL2", "0")
             Else
                 _monitEM.update("A_LEVEL", "0")
             End If
-        ElseIf A_LEVEL.Text <> A_LEVEL.Tag And A_LEVEL.Enabled Or (probe.type = 5 And A_LEVEL2.Text <> A_LEVEL2.Tag) Then
-            If probe.type = 5 Then
+        ElseIf A_LEVEL.Text <> A_LEVEL.Tag And A_LEVEL.Enabled Or (probe.type = probeMonitEM.WP50 And A_LEVEL2.Text <> A_LEVEL2.Tag) Then
+            If probe.type = probeMonitEM.WP50 Then
                 _monitEM.update("A_LEVEL1", A_LEVEL.Text)
                 _monitEM.update("A_LEVEL2", A_LEVEL2.Text)
             Else
@@ -62,7 +62,7 @@ Partial Public Class Main
         End If
         ' A selectedLimit of -1 means no pending choice. It is cleared after sending, so the limit
         ' goes out once.
-        If probe.type = 5 And selectedLimit >= 0 Then
+        If probe.type = probeMonitEM.WP50 And selectedLimit >= 0 Then
             _monitEM.update("LIMIT_WP50", selectedLimit)
             selectedLimit = -1
         End If
@@ -266,7 +266,7 @@ Partial Public Class Main
             Case "CheckBoxBatteryAlarm"
                 A_BATTERY.Enabled = sender.checked
                 If A_BATTERY.Text = "0" And sender.checked = True Then
-                    A_BATTERY.Text = 60
+                    A_BATTERY.Text = monitEM.defaultBatteryAlarm
                 End If
             Case L_SOUND.Name
                 'light selection

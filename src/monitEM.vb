@@ -436,8 +436,8 @@ Public Class monitEM
     End Property
     Public Property type As Integer
         Set(ByVal value As Integer)
-            ' Only 1 writes S; any other value writes N.
-            If value = 1 Then
+            ' Only typeMonitEMSmall writes S; any other value writes N.
+            If value = typeMonitEMSmall Then
                 update("TYPE", "S")
             Else
                 update("TYPE", "N")
@@ -1327,8 +1327,8 @@ Public Class monitEM
     ''' </summary>
     Public Function getInfo() As Integer
         Dim answer As Integer = getInfoSystem()
-        If answer <> 1 Then Return answer
-        'only if error is 1 then read power values.
+        If answer <> responseValue.OK Then Return answer
+        'only if the answer is OK then read power values.
         If USB_POWERED Then Return answer
         Return getInfoPower()
     End Function
@@ -1572,7 +1572,7 @@ Public Class monitEM
 
 
         Select Case probeInfo.type
-            Case 5
+            Case probeMonitEM.WP50
                 If probeInfo.version < 2 Then
 
 
@@ -1610,18 +1610,18 @@ Public Class monitEM
                     End Try
                 End If
 
-            Case 1, 7, 8
+            Case probeMonitEM.WPT, probeMonitEM.WPT2, probeMonitEM.WPwifi
                 value = value.Replace(" ", vbTab)
                 value = value.Replace(vbCrLf, vbTab)
                 param = value.Split(vbTab)
                 ' Two rows p0 p1 p2 and p3 p4 p5 become p0,p3,p1,p4,p2,p5. With too few values the
-                ' index throws and NOK is returned without sending anything, as for type 5.
+                ' index throws and NOK is returned without sending anything, as for WP50.
                 Try
                     value = param(0) & "," & param(3) & "," & param(1) & "," & param(4) & "," & param(2) & "," & param(5)
                 Catch ex As Exception
                     Return responseValue.NOK
                 End Try
-            Case 3, 4, 6, 9, 11, 13, 14 'FAST
+            Case probeMonitEM.WPF3, probeMonitEM.WPF8, probeMonitEM.WPF6, probeMonitEM.WPF18, probeMonitEM.WPH60, probeMonitEM.WPH1000, probeMonitEM.WPF40 'FAST
                 value = value.Replace(" ", vbTab)
                 value = value.Replace(vbCrLf, vbTab)
                 ' Runs of eight tabs, left where blank cells were, are removed before splitting so
@@ -1689,7 +1689,7 @@ Public Class monitEM
         probeInfo = New probeMonitEM(Me.getProbeDetail)
 
         Select Case probeInfo.type
-            Case 1, 7, 8
+            Case probeMonitEM.WPT, probeMonitEM.WPT2, probeMonitEM.WPwifi
                 Dim calibrationValues() As String
 
                 calibrationValues = param(2).Split(",")
@@ -1700,7 +1700,7 @@ Public Class monitEM
                     param(2) = param(2) & calibrationValues(i) & vbTab & calibrationValues(i + 2) & vbTab & calibrationValues(i + 4) & Environment.NewLine
                 Next
 
-            Case 5
+            Case probeMonitEM.WP50
                 Dim calibrationValues() As String
                 calibrationValues = param(2).Split(",")
                 param(2) = ""

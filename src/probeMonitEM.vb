@@ -325,8 +325,7 @@ Public Class probeMonitEM
                     Return "WPH1000"
                 Case WPwifi
                     Return "WP-wifi"
-                ' The literal 5 is WP50.
-                Case 5
+                Case WP50
                     Return "WP50"
                 Case Else
                     Return "unknow"
