@@ -37,7 +37,7 @@ Public Class DialogEthernetPort
         Me.Close()
     End Sub
 
-    Private Sub DialogSerialPort_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DialogEthernetPort_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         CheckBoxSerial.Checked = My.Settings.portEthernetActivated
         ' Setting Checked to its current value raises no CheckedChanged, so the handler is called.
         CheckBoxSerial_CheckedChanged(Nothing, Nothing)

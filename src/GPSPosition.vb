@@ -39,18 +39,18 @@ Public Class GPSPosition
         Dim index As Integer
         Dim indexb As Integer
 
-        Dim hms As String = "."
-        Dim hhmms As String = ""
-        Dim success As Integer
+        Dim dots As String = "."
+        Dim quality As String = ""
+        Dim satellites As Integer
         Dim altitudeUnit As String = ""
         Dim geoidSeparation As Double
-        Dim time As String = ""
+        Dim geoidSeparationUnit As String = ""
         Dim lat1 As Double
         Dim NS As String = ""
         Dim lon1 As Double
         Dim WO As String = ""
-        Dim gpsPositionningOK As Boolean
-        Dim strUnit As String = ""
+        Dim checksumOK As Boolean
+        Dim utcTime As String = ""
         Main._monitEM.stopMapem = False
         ' Drops buffered input so that parsing starts from fresh sentences.
         Main._monitEM.port.ReadExisting()
@@ -72,7 +72,7 @@ Public Class GPSPosition
             If index <> -1 Then
                 ' Takes the text from "$GPGGA" to the character before "$GPGSA", so both must be
                 ' on the same line with GSA after GGA.
-                GPS.decodeGGA(tmps.Substring(index, indexb - index - 1), strUnit, lat1, NS, lon1, WO, hhmms, success, MyGpsPosition.precision, MyGpsPosition.als, altitudeUnit, geoidSeparation, time, gpsPositionningOK)
+                GPS.decodeGGA(tmps.Substring(index, indexb - index - 1), utcTime, lat1, NS, lon1, WO, quality, satellites, MyGpsPosition.precision, MyGpsPosition.als, altitudeUnit, geoidSeparation, geoidSeparationUnit, checksumOK)
                 MyGpsPosition.als = Math.Round(MyGpsPosition.als, 2)
                 ' Southern and western positions are stored as negative values. A sentence the
                 ' decoder rejects leaves the last values, which keep their sign.
@@ -100,12 +100,12 @@ Public Class GPSPosition
                     ButtonLaunch.Text = "Save position in MonitEM"
                     ButtonLaunch.Enabled = True
                 Else
-                    ButtonLaunch.Text = "GPS searching for a fix" & hms
+                    ButtonLaunch.Text = "GPS searching for a fix" & dots
                     ' The label shows one to six dots, then starts again at one.
-                    If hms.Length > 5 Then
-                        hms = "."
+                    If dots.Length > 5 Then
+                        dots = "."
                     Else
-                        hms = hms & "."
+                        dots = dots & "."
                     End If
                 End If
 

@@ -22,10 +22,10 @@ Partial Public Class Main
             ' The count comes back as a string and is converted to a number for the loop bound, so
             ' a non-numeric reply throws. A count of 0 skips the loop: no file is written and no
             ' message appears, yet the status still reports DataDownloaded.
-            Dim nbLines As String = _monitEM.getListData
-            For i As Integer = 0 To nbLines - 1
+            Dim nbFiles As String = _monitEM.getListData
+            For i As Integer = 0 To nbFiles - 1
                 ' Records are requested by 1-based index together with the total count.
-                ligneSave = _monitEM.getData((i + 1), nbLines)
+                ligneSave = _monitEM.getData((i + 1), nbFiles)
                 If (i = 0) Then
                     ' An empty first record ends the method before anything is written, so no file
                     ' is created.
@@ -34,68 +34,68 @@ Partial Public Class Main
                         ToolStripStatusLabel1.Text = My.Resources.NoDataDownloaded
                         Exit Sub
                     End If
-                    Dim versonHead As String
+                    Dim fileHeader As String
                     If Not _monitEM.IsMonitEMLab Then
                         ' The header is built once, only before the first record.
-                        versonHead = My.Resources.BravevikMonitEMData & Environment.NewLine
+                        fileHeader = My.Resources.BravevikMonitEMData & Environment.NewLine
                     Else
-                        versonHead = My.Resources.BravevikMonitEMLabData & Environment.NewLine
+                        fileHeader = My.Resources.BravevikMonitEMLabData & Environment.NewLine
                     End If
-                    versonHead = versonHead & My.Resources._Date & " " & Now.ToString & Environment.NewLine
-                    versonHead = versonHead & My.Resources.MonitEMSerial & " " & _monitEM.getSerial & Environment.NewLine
+                    fileHeader = fileHeader & My.Resources._Date & " " & Now.ToString & Environment.NewLine
+                    fileHeader = fileHeader & My.Resources.MonitEMSerial & " " & _monitEM.getSerial & Environment.NewLine
                     ' Type 1 is the integrated probe, which has no separate probe serial.
                     If _monitEM.type <> monitEM.typeMonitEMSmall Then ' integrated probe (1)
-                        versonHead = versonHead & My.Resources.ProbeSerial & " " & _monitEM.probeName & Environment.NewLine
+                        fileHeader = fileHeader & My.Resources.ProbeSerial & " " & _monitEM.probeName & Environment.NewLine
                     Else
-                        versonHead = versonHead & My.Resources.ProbeIntegrated & Environment.NewLine
+                        fileHeader = fileHeader & My.Resources.ProbeIntegrated & Environment.NewLine
                     End If
-                    versonHead = versonHead & My.Resources.probeType & ": " & monitEMprobe.typeName & Environment.NewLine
-                    versonHead = versonHead & My.Resources.Frequencies & ": " & monitEMprobe.frequencies & Environment.NewLine
+                    fileHeader = fileHeader & My.Resources.probeType & ": " & monitEMprobe.typeName & Environment.NewLine
+                    fileHeader = fileHeader & My.Resources.Frequencies & ": " & monitEMprobe.frequencies & Environment.NewLine
                     ' E+H probes get a blank line instead of a units line, so the header has the
                     ' same number of lines. Their units are given by the Limit column described
                     ' below.
                     If monitEMprobe.type = probeMonitEM.WP50 Then ' E+H (5)
-                        versonHead = versonHead & Environment.NewLine
+                        fileHeader = fileHeader & Environment.NewLine
                     Else
-                        versonHead = versonHead & My.Resources.Units & " " & monitEMprobe.units & Environment.NewLine
+                        fileHeader = fileHeader & My.Resources.Units & " " & monitEMprobe.units & Environment.NewLine
                     End If
                     ' monitEMprobe2 must be set whenever isDobleProbe is true.
                     If _monitEM.isDobleProbe Then
-                        versonHead = versonHead & My.Resources.Frequencies & "2: " & monitEMprobe2.frequencies & Environment.NewLine
-                        versonHead = versonHead & My.Resources.Units & "2: " & monitEMprobe2.units & Environment.NewLine
+                        fileHeader = fileHeader & My.Resources.Frequencies & "2: " & monitEMprobe2.frequencies & Environment.NewLine
+                        fileHeader = fileHeader & My.Resources.Units & "2: " & monitEMprobe2.units & Environment.NewLine
                         ' Firmware 2.28 and later adds instantaneous maximum columns to each
                         ' record.
                         If _monitEM.firmwareNumerique >= 2.28 Then
-                            versonHead = versonHead & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.Value & " probe1 avg max," & My.Resources.Value & "probe2 avg max," & My.Resources.Value & "probe1 inst max," & My.Resources.Value & "probe2 inst max"
+                            fileHeader = fileHeader & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.Value & " probe1 avg max," & My.Resources.Value & "probe2 avg max," & My.Resources.Value & "probe1 inst max," & My.Resources.Value & "probe2 inst max"
                         Else
-                            versonHead = versonHead & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.Value & "probe1 avg max," & My.Resources.Value & "probe2 avg max"
+                            fileHeader = fileHeader & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.Value & "probe1 avg max," & My.Resources.Value & "probe2 avg max"
                         End If
                     Else 'without doble probe
                         If monitEMprobe.type = probeMonitEM.WP50 Then
                             If _monitEM.firmwareNumerique >= 2.28 Then
-                                versonHead = versonHead & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.Value & " E avg max," & My.Resources.Value & " H avg max," & My.Resources.Value & " E inst max," & My.Resources.Value & " H inst max, Limit  0=workers (units in %) 1=public (units in %)   2=none (units in V/m and uT)"
+                                fileHeader = fileHeader & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.Value & " E avg max," & My.Resources.Value & " H avg max," & My.Resources.Value & " E inst max," & My.Resources.Value & " H inst max, Limit  0=workers (units in %) 1=public (units in %)   2=none (units in V/m and uT)"
                             Else
-                                versonHead = versonHead & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.Value & " E," & My.Resources.Value & " H, Limit  0=workers (units in %) 1=public (units in %)   2=none (units in V/m and uT)"
+                                fileHeader = fileHeader & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.Value & " E," & My.Resources.Value & " H, Limit  0=workers (units in %) 1=public (units in %)   2=none (units in V/m and uT)"
                             End If
                         Else 'other probes
                             If _monitEM.firmwareNumerique >= 2.28 Then
                                 ' The fast RMS column appears only if both the station setting and
                                 ' the probe feature are present.
                                 If _monitEM.MaxFastRMS And _monitEM.probe.hasMaxFastFeature Then
-                                    versonHead = versonHead & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.MaxAvg & "," & My.Resources.MaxInstant & "," & My.Resources.MaxFastRMS
+                                    fileHeader = fileHeader & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.MaxAvg & "," & My.Resources.MaxInstant & "," & My.Resources.MaxFastRMS
                                 Else
-                                    versonHead = versonHead & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.MaxAvg & "," & My.Resources.MaxInstant
+                                    fileHeader = fileHeader & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.MaxAvg & "," & My.Resources.MaxInstant
                                 End If
                             Else
-                                versonHead = versonHead & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.MaxAvg
+                                fileHeader = fileHeader & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.MaxAvg
                             End If
                         End If
                     End If
                     ' Every branch above ends without a newline, and this line ends the column
                     ' line.
-                    versonHead = versonHead & Environment.NewLine
+                    fileHeader = fileHeader & Environment.NewLine
                     ' The header replaces a file picked in the dialog; the records go after it.
-                    System.IO.File.WriteAllText(path, versonHead)
+                    System.IO.File.WriteAllText(path, fileHeader)
                 End If
                 System.IO.File.AppendAllText(path, ligneSave)
             Next i
@@ -120,40 +120,40 @@ Partial Public Class Main
             ToolStripStatusLabel1.Text = My.Resources.DownloadingData
             Dim path As String = sfdSauvMapem.FileName
             Dim ligneSave As String
-            Dim nbLines As String = _monitEM.getListMapem()
-            For i As Integer = 0 To nbLines - 1
-                ligneSave = _monitEM.getMapem((i + 1), nbLines)
+            Dim nbFiles As String = _monitEM.getListMapem()
+            For i As Integer = 0 To nbFiles - 1
+                ligneSave = _monitEM.getMapem((i + 1), nbFiles)
                 If (i = 0) Then
                     If (ligneSave = "") Then
                         MsgBox(My.Resources.NoDataToDownload, MsgBoxStyle.OkOnly, My.Resources.information)
                         ToolStripStatusLabel1.Text = My.Resources.NoDataDownloaded
                         Exit Sub
                     End If
-                    Dim versonHead As String
-                    versonHead = My.Resources.BravevikMonitEMData & Environment.NewLine
-                    versonHead = versonHead & My.Resources._Date & " " & Now.ToString & Environment.NewLine
-                    versonHead = versonHead & My.Resources.MonitEMSerial & " " & _monitEM.getSerial & Environment.NewLine
+                    Dim fileHeader As String
+                    fileHeader = My.Resources.BravevikMonitEMData & Environment.NewLine
+                    fileHeader = fileHeader & My.Resources._Date & " " & Now.ToString & Environment.NewLine
+                    fileHeader = fileHeader & My.Resources.MonitEMSerial & " " & _monitEM.getSerial & Environment.NewLine
                     If _monitEM.type <> monitEM.typeMonitEMSmall Then ' integrated probe (1)
-                        versonHead = versonHead & My.Resources.ProbeSerial & " " & _monitEM.probeName & Environment.NewLine
+                        fileHeader = fileHeader & My.Resources.ProbeSerial & " " & _monitEM.probeName & Environment.NewLine
                     Else
-                        versonHead = versonHead & My.Resources.ProbeIntegrated & Environment.NewLine
+                        fileHeader = fileHeader & My.Resources.ProbeIntegrated & Environment.NewLine
                     End If
-                    versonHead = versonHead & My.Resources.Frequencies & ": " & monitEMprobe.frequencies & Environment.NewLine
-                    versonHead = versonHead & My.Resources.Units & " " & monitEMprobe.units & Environment.NewLine
+                    fileHeader = fileHeader & My.Resources.Frequencies & ": " & monitEMprobe.frequencies & Environment.NewLine
+                    fileHeader = fileHeader & My.Resources.Units & " " & monitEMprobe.units & Environment.NewLine
                     ' A second value column is added for a double probe and also for an E+H probe.
                     If _monitEM.isDobleProbe Or monitEMprobe.type = probeMonitEM.WP50 Then ' 2 probes
                         If _monitEM.isDobleProbe Then
-                            versonHead = versonHead & My.Resources.Frequencies & "2: " & monitEMprobe2.frequencies & Environment.NewLine
-                            versonHead = versonHead & My.Resources.Units & "2: " & monitEMprobe2.units & Environment.NewLine
+                            fileHeader = fileHeader & My.Resources.Frequencies & "2: " & monitEMprobe2.frequencies & Environment.NewLine
+                            fileHeader = fileHeader & My.Resources.Units & "2: " & monitEMprobe2.units & Environment.NewLine
                         End If
-                        versonHead = versonHead & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.Value & "," & My.Resources.Value & "2," & "GPGGA,gps_time,lat,N/S,lon,E/O,fix,number_satellites,diution,height,M,geoid_height,M,,*CRC,GPGSA,A,3D_fix,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PDOP,HDOP,VDOP*CRC"
+                        fileHeader = fileHeader & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.Value & "," & My.Resources.Value & "2," & "GPGGA,gps_time,lat,N/S,lon,E/O,fix,number_satellites,diution,height,M,geoid_height,M,,*CRC,GPGSA,A,3D_fix,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PDOP,HDOP,VDOP*CRC"
                     Else 'without doble probe
-                        versonHead = versonHead & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.Value & "," & "GPGGA,gps_time,lat,N/S,lon,E/O,fix,number_satellites,diution,height,M,geoid_height,M,,*CRC,GPGSA,A,3D_fix,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PDOP,HDOP,VDOP*CRC"
+                        fileHeader = fileHeader & My.Resources._Date & "," & My.Resources._Time & "," & My.Resources.Value & "," & "GPGGA,gps_time,lat,N/S,lon,E/O,fix,number_satellites,diution,height,M,geoid_height,M,,*CRC,GPGSA,A,3D_fix,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PRN,PDOP,HDOP,VDOP*CRC"
                     End If
-                    versonHead = versonHead & Environment.NewLine
+                    fileHeader = fileHeader & Environment.NewLine
 
                     ' Same header-once and append rules as SaveData.
-                    System.IO.File.WriteAllText(path, versonHead)
+                    System.IO.File.WriteAllText(path, fileHeader)
                 End If
 
                 System.IO.File.AppendAllText(path, ligneSave)
@@ -166,26 +166,26 @@ Partial Public Class Main
     End Sub
 
     Private Sub SaveLog()
-        Dim sfdSauvMapem As New SaveFileDialog
-        With sfdSauvMapem
+        Dim sfdSauvLog As New SaveFileDialog
+        With sfdSauvLog
             .Title = My.Resources.SaveFile
             .FileName = "monitEM_Log_" & _monitEM.getSerial & "_" & Now.ToString("yyyyMMddHHmm")
             .DefaultExt = ".txt"
             .Filter = "(*.txt)|*.txt"
         End With
 
-        If sfdSauvMapem.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
+        If sfdSauvLog.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
             _monitEM.workingMode = monitEM.mode.Setup
             ToolStripStatusLabel1.Text = My.Resources.DownloadingLog
-            Dim path As String = sfdSauvMapem.FileName
+            Dim path As String = sfdSauvLog.FileName
             ' The log is written with no header and no empty-record check. A count of 0 creates no
             ' file.
-            Dim nbLines As String = _monitEM.getListLog()
-            For i As Integer = 0 To nbLines - 1
+            Dim nbFiles As String = _monitEM.getListLog()
+            For i As Integer = 0 To nbFiles - 1
                 ' The first entry replaces a file picked in the dialog; each next one is appended
                 ' as the station returns it.
                 If i = 0 Then System.IO.File.WriteAllText(path, "")
-                System.IO.File.AppendAllText(path, _monitEM.getLog((i + 1), nbLines))
+                System.IO.File.AppendAllText(path, _monitEM.getLog((i + 1), nbFiles))
             Next i
             ToolStripStatusLabel2.Text = ""
             ToolStripStatusLabel1.Text = My.Resources.LogDownloaded

@@ -69,15 +69,13 @@ Partial Public Class Main
 
 #Region "Interface_Management"
 
-    ' updateMode(0)
     Private Sub NormalToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles NormalToolStripMenuItem.Click
         mode = UI.normal
         updateUIMode()
     End Sub
 
-    ' updateMode(1)
-    Private Sub AdvanceToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AdvancedToolStripMenuItem.Click
+    Private Sub AdvancedToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AdvancedToolStripMenuItem.Click
         ' Advanced mode needs explicit confirmation. Cancel leaves mode unchanged.
         Dim result As MsgBoxResult = MsgBox(My.Resources.warningAdvanced, MsgBoxStyle.OkCancel, My.Resources.warning)
         If result = MsgBoxResult.Ok Then
@@ -178,7 +176,6 @@ Partial Public Class Main
         updateControls()
     End Sub
 
-    ' updateControls
     Private Sub updateControls()
         ' With MapEM on, the interval combos are replaced by fixed labels. The averaging label
         ' never appears in mode 0. Turning MapEM off re-shows only T_MEMORY; T_WINDOWS depends on
@@ -221,7 +218,6 @@ Partial Public Class Main
 
 #Region "Connection"
 
-    ' SERIAL_KeyPress
     Private Sub SERIAL_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) _
         Handles SERIAL.KeyPress, PROBE.KeyPress
         ' If mode is not advanced, the serial is not editable
@@ -231,7 +227,6 @@ Partial Public Class Main
         End If
     End Sub
 
-    ' updateButtonDependingOnOnlineMode()
     Private Sub updateButtonDependingOnOnlineMode()
 
         ' Decision table (USB supply is supply mode). Setup on and no USB supply: Ethernet enables
@@ -280,7 +275,7 @@ Partial Public Class Main
     '    Secure . WEBPAGE HTTPS
     '--------------------------------------------------------------------------------------------
 
-    Private Sub HTTPS_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+    Private Sub HTTPS_ON_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles HTTPS_ON.CheckedChanged
         ' Tag holds the last state sent to the unit. A command goes out only when Checked differs
         ' from it, and Tag is updated after sending.
@@ -362,7 +357,6 @@ Partial Public Class Main
         AboutBox1.ShowDialog()
     End Sub
 
-    ' decryptFile
     Private Sub DecriptFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles DecriptFileToolStripMenuItem.Click
         Dim openFileDialog As New OpenFileDialog()
@@ -443,7 +437,7 @@ Partial Public Class Main
         selectedRange = sender.tag
     End Sub
 
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
+    Private Sub LimitSelection(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
         Button4.Click, Button5.Click, Button6.Click, _
         NoneToolStripMenuItem.Click, GeneralToolStripMenuItem.Click, WorkersToolStripMenuItem.Click
         ' This only records the limit and a pending command name. Nothing is sent to the unit
@@ -456,7 +450,7 @@ Partial Public Class Main
 
 #Region "Components and graphics"
 
-    Private Sub GroupBoxFieldWP50_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) _
+    Private Sub GroupBoxFieldDobleValue_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) _
         Handles GroupBoxFieldDobleValue.Paint
         Dim g As Graphics = GroupBoxFieldDobleValue.CreateGraphics()
         ' The two three-line fans start at (200,27) and (200,70), fixed pixel positions in the
@@ -526,7 +520,6 @@ Partial Public Class Main
         Cursor.Current = Cursors.Default
     End Sub
 
-    ' ToolStripTextBoxPortNumber_KeyPress
     Private Sub ToolStripTextBoxPortNumber_KeyPress(ByVal sender As Object,
                                                     ByVal e As System.Windows.Forms.KeyPressEventArgs)
         ' Only backspace (8) and the digits '0'..'9' (48..57) get through.
@@ -538,7 +531,6 @@ Partial Public Class Main
     End Sub
 
 
-    ' PortToolStripMenuItem_Click
     Private Sub PortToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles PortToolStripMenuItem.Click
         ' This is a notice only. The serial port dialog still opens.
@@ -600,7 +592,7 @@ Partial Public Class Main
         _formLiveView.Show()
     End Sub
 
-    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles ButtonTemporalGraph.Click
+    Private Sub ButtonTemporalGraph_Click(sender As Object, e As EventArgs) Handles ButtonTemporalGraph.Click
         ButtonTemporalGraph.Visible = False
         _formLiveView = New FormLiveView
         ' The live graph averages over the window currently selected in T_WINDOWS, even when that
@@ -642,7 +634,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub Button7_Click_1(sender As Object, e As EventArgs) Handles Button7.Click
+    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
         GPSPosition.ShowDialog()
     End Sub
 

@@ -6,7 +6,7 @@ Partial Public Class Main
     ''' Only indexes 0 to 2 are saved. ChangeUICulture does not re-translate forms that are already
     ''' open, hence the restart message.
     ''' </summary>
-    Private Sub ToolStripComboBox1_Click(sender As Object, e As EventArgs) Handles ToolStripComboBox1.SelectedIndexChanged
+    Private Sub ToolStripComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ToolStripComboBox1.SelectedIndexChanged
         Select Case ToolStripComboBox1.SelectedIndex
             Case 0
                 My.Settings.language = "en"
@@ -110,10 +110,8 @@ Partial Public Class Main
             End If
 
             If connected Then
-                'GuiMonitmeeMOneConnectino
                 GuiMonitEMFirstConnection()
             Else
-                'DesConectadoBuscando
                 ToolStripStatusLabel1.Text = My.Resources.MonitEMSearching
             End If
 

@@ -175,12 +175,12 @@ Public Class TelnetClient
             _client = New TcpClient
             result = _client.BeginConnect(_hostname, _port, Nothing, Nothing)
 
-            Dim success As WaitHandle = result.AsyncWaitHandle
+            Dim connectWait As WaitHandle = result.AsyncWaitHandle
             Try
                 ' Polls for up to 1.5 s in 1 ms waits while pumping messages, so the UI stays
                 ' responsive and event handlers can run re-entrantly during the loop.
-                Dim startDate As DateTime = Now.AddMilliseconds(1500)
-                While Now < startDate
+                Dim deadline As DateTime = Now.AddMilliseconds(1500)
+                While Now < deadline
                     If result.AsyncWaitHandle.WaitOne(1, False) Then
                         ' If the attempt completed with an error, GetStream throws and the outer
                         ' Catch returns NotAccepted, with the link still marked closed.
@@ -195,7 +195,7 @@ Public Class TelnetClient
                 _client.Close()
             Finally
                 ' Runs on every path, including the early Return.
-                success.Close()
+                connectWait.Close()
             End Try
         Catch ex As Exception
             ' A client whose attempt failed is closed.

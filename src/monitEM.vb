@@ -766,7 +766,7 @@ Public Class monitEM
         ' only ends on HTTP_CONNECTION_END, on SERIAL_ACK for lab units, or after 30 s of silence.
         Dim complete As Object = 0
         Dim lastPos As Long
-        Dim CREGOCount As Object = 0
+        Dim CREG0Count As Object = 0
         Dim SimNotInsertedCounter As Object = 0
         Dim SimNotInsertedLast As Object = 0
         Dim http_transmit_size As Integer
@@ -878,10 +878,10 @@ Public Class monitEM
                         complete = 99
                     End If
                 Case 4
-                    Dim tmpLastPases As Long = log.IndexOf("AT+CPIN=")
+                    Dim pinCommandPos As Long = log.IndexOf("AT+CPIN=")
                     ' The PIN is judged only once an OK appears after the AT+CPIN= command. A
                     ' setup error reported by then means the PIN could not be entered.
-                    If tmpLastPases > 0 And log.LastIndexOf("OK") > tmpLastPases Then
+                    If pinCommandPos > 0 And log.LastIndexOf("OK") > pinCommandPos Then
                         If log.IndexOf("HTTP_CONNECTION_ERROR: Modem setup error") > 0 Then
                             My.Forms.Testcommunication.TextBoxLogCommunication.AppendText(My.Resources.SIMPINNotAbleToIntroduce & Environment.NewLine)
                             complete = 99
@@ -915,11 +915,11 @@ Public Class monitEM
                     End If
                     If log.LastIndexOf("+CREG: 0,0") > lastPos Then
                         lastPos = log.LastIndexOf("+CREG: 0,0")
-                        CREGOCount += 1
+                        CREG0Count += 1
                         My.Forms.Testcommunication.TextBoxLogCommunication.AppendText(".")
                         ' After more than 30 not-registered reports the denial message is repeated
                         ' on every further report, without failing the test.
-                        If CREGOCount > 30 Then
+                        If CREG0Count > 30 Then
                             My.Forms.Testcommunication.TextBoxLogCommunication.AppendText(Environment.NewLine & My.Resources.SIMNotAllowedToRegister & Environment.NewLine)
                         End If
                     End If
@@ -1249,12 +1249,12 @@ Public Class monitEM
                 If line.Contains("A;Relay") Then RELAY = 1 'new version 1.2
                 If line.Contains("D;Relay") Then RELAY = 0 'new version 1.2
                 If line.Contains("MaxFast") Then
-                    Dim maxfastoValues As String()
-                    maxfastoValues = line.Split(New Char() {";"})
-                    lastSample.X_fast = maxfastoValues(0)
-                    lastSample.Y_fast = maxfastoValues(1)
-                    lastSample.Z_fast = maxfastoValues(2)
-                    lastSample.Total_fast = maxfastoValues(3)
+                    Dim maxFastValues As String()
+                    maxFastValues = line.Split(New Char() {";"})
+                    lastSample.X_fast = maxFastValues(0)
+                    lastSample.Y_fast = maxFastValues(1)
+                    lastSample.Z_fast = maxFastValues(2)
+                    lastSample.Total_fast = maxFastValues(3)
 
                 End If
 
@@ -1287,31 +1287,31 @@ Public Class monitEM
     ''' does not parse.
     ''' </summary>
     Public Function getOffsetWithNoise()
-        Dim valueScape As String()
+        Dim replyLines As String()
         Dim joined As String
         writeCommand("GET_SAMPLE+O+N", timeout:=10000)
 
-        valueScape = _response.Split(New Char() {vbCr})
+        replyLines = _response.Split(New Char() {vbCr})
 
-        If valueScape(0).Contains("GET_SAMPLE+O+N") Then
+        If replyLines(0).Contains("GET_SAMPLE+O+N") Then
 
             Try
                 ' A reply of more than 28 lines carries the full set, and every line up to the OK
                 ' line is joined. Otherwise the first four data lines are returned.
-                If valueScape.Length > 28 Then
+                If replyLines.Length > 28 Then
                     joined = ""
                     Dim i As Integer = 1
-                    While valueScape(i).Contains("OK") = False
+                    While replyLines(i).Contains("OK") = False
                         If joined = "" Then
-                            joined = valueScape(i).Replace(Chr(10), "")
+                            joined = replyLines(i).Replace(Chr(10), "")
                         Else
-                            joined = joined & ";" & valueScape(i).Replace(Chr(10), "")
+                            joined = joined & ";" & replyLines(i).Replace(Chr(10), "")
                         End If
                         i = i + 1
                     End While
                     Return joined 'No Offset calibration
                 End If
-                Return valueScape(1) & ";" & valueScape(2) & ";" & valueScape(3) & ";" & valueScape(4)
+                Return replyLines(1) & ";" & replyLines(2) & ";" & replyLines(3) & ";" & replyLines(4)
             Catch ex As Exception
                 Return ""
             End Try
@@ -1793,11 +1793,11 @@ Public Class monitEM
         Dim TO_Time As DateTime
         Dim I_Time As DateTime
         Dim navigationTime As DateTime
-        Dim obertura As String = vbCrLf & "OK" & vbCrLf
+        Dim terminator As String = vbCrLf & "OK" & vbCrLf
         Dim errors As String = vbCrLf & "ERROR" & vbCrLf
 
         If response <> "" Then
-            obertura = response
+            terminator = response
         End If
         ' GET_SAMPLE and SAMPLE_CHANNEL commands are never written to the log, and file-read
         ' replies are kept out at the reply stage. Every other command and reply adds to the log
@@ -1841,7 +1841,7 @@ loopStats:  _response = _response & port.ReadExisting()
             ' Polls every 10 ms until the reply holds the expected terminator or a CRLF ERROR CRLF
             ' line. A custom response string replaces only the OK terminator, so an error reply
             ' still ends the wait early.
-            If _response.Contains(obertura) = False And _response.Contains(errors) = False Then GoTo loopStats
+            If _response.Contains(terminator) = False And _response.Contains(errors) = False Then GoTo loopStats
 
             navigationTime = Now
 

@@ -14,31 +14,31 @@ Public Class register
     ''' </summary>
     Public Function getCommPort(Optional ByVal pattern As String = "")
 
-        Dim listOfProbe As RegistryKey
-        listOfProbe = My.Computer.Registry.LocalMachine.OpenSubKey("HARDWARE\DEVICEMAP\SERIALCOMM")
+        Dim serialCommKey As RegistryKey
+        serialCommKey = My.Computer.Registry.LocalMachine.OpenSubKey("HARDWARE\DEVICEMAP\SERIALCOMM")
 
-        If listOfProbe Is Nothing Then
+        If serialCommKey Is Nothing Then
             Return Nothing
         End If
 
-        Dim listOfString(listOfProbe.ValueCount - 1) As String
+        Dim portNames(serialCommKey.ValueCount - 1) As String
         Dim i As Integer
 
-        For Each ValueName As String In listOfProbe.GetValueNames
+        For Each ValueName As String In serialCommKey.GetValueNames
             If Not pattern = "" Then
                 If ValueName.Contains(pattern) Then
-                    listOfString(i) = listOfProbe.GetValue(ValueName)
+                    portNames(i) = serialCommKey.GetValue(ValueName)
                 End If
             Else
-                listOfString(i) = listOfProbe.GetValue(ValueName)
+                portNames(i) = serialCommKey.GetValue(ValueName)
             End If
             ' The index advances for skipped names too, which keeps slots aligned with
             ' GetValueNames.
             i = i + 1
         Next
-        listOfProbe.Close()
+        serialCommKey.Close()
 
-        Return listOfString
+        Return portNames
 
     End Function
 
