@@ -111,11 +111,11 @@ Public Class DialogSerialPort
     ''' These values are the unit's codes. The rate appears only in the name.
     ''' </summary>
     Public Enum baudrate
-        b_9600 = &H3S
-        b_19200 = &H5S
-        b_38400 = &H7S
-        b_57600 = &H9S
-        b_115200 = &HAS
+        b_9600 = &H3
+        b_19200 = &H5
+        b_38400 = &H7
+        b_57600 = &H9
+        b_115200 = &HA
     End Enum
 
     Public Enum serialMode

@@ -1,6 +1,5 @@
 Public Class GPS
     Public Shared Function calcChecksum(ByVal inp As String) As Integer
-        Dim Returnvalue As Integer
         Dim i As Integer
         Dim Result As Integer = 0
         For i = 1 To Len(inp)
@@ -8,15 +7,12 @@ Public Class GPS
             ' gives 0.
             Result = Result Xor Asc(Mid(inp, i, 1))
         Next i
-        Returnvalue = Result
-        Return Returnvalue
+        Return Result
     End Function
 
     Public Shared Function Hex2Dec(ByVal HexNum) As Long
-        Dim HexValue
         ' The "&h" prefix makes CLng read the text as hexadecimal, so "4F" gives 79.
-        HexValue = CLng("&h" & HexNum)
-        Return HexValue
+        Return CLng("&h" & HexNum)
     End Function
 
     Public Shared Sub decodeGGA(ByVal inp As String,

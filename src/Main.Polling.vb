@@ -389,7 +389,7 @@ Partial Public Class Main
                 ' indexing goes out of range.
                 Dim temp As String() = _monitEM.getOffsetWithNoise().split(";")
                 Dim i As Integer = 0
-                Dim cicles As Object = 2
+                Dim cicles As Integer = 2
                 If Not temp(0) = "" Then
                     TextBoxOffset.Text = "Offset:" & Environment.NewLine
                     If temp.Length > 129 Then

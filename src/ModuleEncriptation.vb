@@ -39,8 +39,7 @@ Module ModuleEncriptation
             Dim objDESEncrypt As ICryptoTransform = .CreateEncryptor
             Dim objCryptoStream As New CryptoStream(objFileStreamWrite, objDESEncrypt, CryptoStreamMode.Write)
 
-            Dim dataByte(InputString.Length - 1) As Byte
-            dataByte = Encoding.Default.GetBytes(InputString)
+            Dim dataByte As Byte() = Encoding.Default.GetBytes(InputString)
 
             ' Write the encrypted data to the output file, every byte of the encoded text.
             objCryptoStream.Write(dataByte, 0, dataByte.Length)

@@ -36,7 +36,7 @@ Public Class FirmwareUpdate
     Public Sub updateProcess(ByVal filename As String)
         Dim mysr As IO.StreamReader = New IO.StreamReader(filename)
         Dim myStringBuilder As System.Text.StringBuilder
-        Dim UpdateBufferSize
+        Dim UpdateBufferSize As Integer
         'Buffer size; the device controls the incoming bytes so we need to trick it here
         If (Main._monitEM.portBaudrate < 19200) Then
             UpdateBufferSize = 1000
@@ -59,7 +59,7 @@ Public Class FirmwareUpdate
             TextBoxLog.AppendText(".")
             ' The chunk length is announced before its data, and the device must answer with CRLF
             ' OK CRLF within 3000.
-            If Main._monitEM.writeCommand("FIRMWARE_FILE+W," & CInt(myStringBuilder.Length).ToString, 3000, vbCrLf & "OK" & vbCrLf, False, "", True) <> monitEM.responseValue.OK Then
+            If Main._monitEM.writeCommand("FIRMWARE_FILE+W," & myStringBuilder.Length.ToString, 3000, vbCrLf & "OK" & vbCrLf, False, "", True) <> monitEM.responseValue.OK Then
                 TextBoxLog.AppendText(My.Resources.ErrorUploadingFile & " " & Environment.NewLine)
                 ' Every failure path sends +C and then +E before leaving, so the device gets the
                 ' same abort sequence at each step.

@@ -3,7 +3,7 @@ Imports System.Threading
 
 
 Public Class monitEM
-    Public Shadows Structure Position
+    Public Structure Position
         Dim gpsok As Integer
         Dim eas As Double
         Dim nor As Double
@@ -683,7 +683,7 @@ Public Class monitEM
 
 
         'connect to the last COM Port
-        Dim reg As Object = New register()
+        Dim reg As New register()
         Try
             ports = reg.getCommPort("USBSER")
         Catch ex As Exception
@@ -764,11 +764,11 @@ Public Class monitEM
         ' Runs the server connection test as a state machine on complete. Each step waits for a
         ' marker in the modem trace, and 99 means failed. Reaching 99 does not stop the loop. It
         ' only ends on HTTP_CONNECTION_END, on SERIAL_ACK for lab units, or after 30 s of silence.
-        Dim complete As Object = 0
+        Dim complete As Integer = 0
         Dim lastPos As Long
-        Dim CREG0Count As Object = 0
-        Dim SimNotInsertedCounter As Object = 0
-        Dim SimNotInsertedLast As Object = 0
+        Dim CREG0Count As Integer = 0
+        Dim SimNotInsertedCounter As Integer = 0
+        Dim SimNotInsertedLast As Integer = 0
         Dim http_transmit_size As Integer
         Dim http_send_counter As Integer
         Dim model As String = modelModem.TC63i 'by defect under test
@@ -1371,7 +1371,7 @@ Public Class monitEM
                 Case "IP_PORT" : IP_PORT = params(1) : If IP_PORT = "N" Then IP_PORT = ""
                 Case "SERIAL" : SERIAL = params(1)
                 Case "T_MEMORY" : T_MEMORY = params(1)
-                Case "T_DOWNLOAD" : T_DOWNLOAD = params(1).ToString
+                Case "T_DOWNLOAD" : T_DOWNLOAD = params(1)
                 Case "A_LEVEL" : A_LEVEL = params(1) : If A_LEVEL = "N" Then A_LEVEL = "0"
                 Case "A_LEVELF" : A_LEVELF = params(1) : If A_LEVELF = "N" Then A_LEVELF = "0"
                 ' A_LEVEL1 fills the same field as A_LEVEL, so whichever comes later in the reply
@@ -1457,7 +1457,6 @@ Public Class monitEM
 
             End If
         Catch ex As Exception
-            value = value
         End Try
     End Sub
     ''' <summary>
@@ -1466,7 +1465,6 @@ Public Class monitEM
     ''' </summary>
     Public Function GetValue(ByVal whichOne As String) As Object
         Dim fi As System.Reflection.FieldInfo
-        Dim value As Object
 
         Try
             If Not String.IsNullOrEmpty(whichOne) Then
@@ -1482,7 +1480,6 @@ Public Class monitEM
                 Return ""
             End If
         Catch ex As Exception
-            value = 0
             Return ""
         End Try
     End Function
@@ -1821,11 +1818,6 @@ Public Class monitEM
                 port.Write(command)
             End If
 
-            If NormalCommand Then
-                'null statement
-            Else
-
-            End If
 loopStats:  _response = _response & port.ReadExisting()
 
             ' On timeout whatever arrived so far stays in _response and is appended to the log, so

@@ -106,7 +106,7 @@ Public Class probeMonitEM
                 If position = -1 Then
                     _class = 0
                 Else
-                    _class = CInt(_probeName.Substring((position + 1), 1))
+                    _class = CInt(_probeName.Substring(position + 1, 1))
                 End If
                 If _class < 1 Or _class > 9 Then
                     _class = 0
@@ -126,7 +126,7 @@ Public Class probeMonitEM
                 If position = -1 Then
                     _version = 0
                 Else
-                    _version = CInt(_probeName.Substring((position + 1), 1))
+                    _version = CInt(_probeName.Substring(position + 1, 1))
                 End If
 
                 If _version < 1 Or _version > 9 Then
