@@ -149,7 +149,7 @@ Partial Public Class Main
                     ' USB or serial, the device is first asked to go to Setup, and Reset runs only
                     ' if workingMode then reads back as Normal.
                     If _monitEM.lastResponse = "" Then                                          'si no hi ha hagut resposta
-                        If _monitEM.workingMode = monitEM.mode.normal And Not _monitEM.connectionType = communicatorClient.connectionType.Ethernet Then        'en funcionament normal, faig un reset.
+                        If _monitEM.workingMode = monitEM.mode.Normal And Not _monitEM.connectionType = communicatorClient.connectionType.Ethernet Then        'en funcionament normal, faig un reset.
                             _monitEM.workingMode = monitEM.mode.Setup
                             If _monitEM.workingMode = monitEM.mode.Normal Then
                                 Reset()
@@ -177,7 +177,7 @@ Partial Public Class Main
                                     Catch ex As Exception
                                     End Try
                                     Try
-                                        If _monitEM.workingMode = monitEM.mode.normal And _monitEM.MaxFastRMS And monitEMprobe.hasMaxFastFeature Then
+                                        If _monitEM.workingMode = monitEM.mode.Normal And _monitEM.MaxFastRMS And monitEMprobe.hasMaxFastFeature Then
                                             TextBoxLog.Text &= "X_fast: " & _monitEM.lastSample.X_fast & Environment.NewLine & "Y_fast: " & _monitEM.lastSample.Y_fast & Environment.NewLine & "Z_fast: " & _monitEM.lastSample.Z_fast & Environment.NewLine & "Total_fast: " & _monitEM.lastSample.Total_fast & Environment.NewLine & Environment.NewLine
                                         End If
                                     Catch ex As Exception
@@ -204,13 +204,13 @@ Partial Public Class Main
                                     LabelEFieldValueX.Text = _monitEM.lastSample.X
                                     LabelEFieldValueY.Text = _monitEM.lastSample.Y
                                     LabelEFieldValueZ.Text = _monitEM.lastSample.Z
-                                    LabelElectricFieldValueTotal.Text = _monitEM.lastSample.total
+                                    LabelElectricFieldValueTotal.Text = _monitEM.lastSample.Total
                                     selectedField = MagneticField
                                 Else
                                     LabelHFieldValueX.Text = _monitEM.lastSample.X
                                     LabelHFieldValueY.Text = _monitEM.lastSample.Y
                                     LabelHFieldValueZ.Text = _monitEM.lastSample.Z
-                                    LabelMagneticFieldValueTotal.Text = _monitEM.lastSample.total
+                                    LabelMagneticFieldValueTotal.Text = _monitEM.lastSample.Total
                                     selectedField = ElectricField
                                 End If
                                 _monitEM.setCanal(selectedField, selectedRange)
@@ -228,7 +228,7 @@ Partial Public Class Main
                                 LabelEFieldValueX.Text = _monitEM.lastSample.X
                                 LabelEFieldValueY.Text = _monitEM.lastSample.Y
                                 LabelEFieldValueZ.Text = _monitEM.lastSample.Z
-                                LabelElectricFieldValueTotal.Text = _monitEM.lastSample.total
+                                LabelElectricFieldValueTotal.Text = _monitEM.lastSample.Total
                                 _monitEM.setCanal(Probe2, -1)
                                 ' In administration mode the second channel only feeds TextBoxLog2, and the H
                                 ' labels keep their previous values.
@@ -249,7 +249,7 @@ Partial Public Class Main
                                         LabelHFieldValueX.Text = _monitEM.lastSample.X
                                         LabelHFieldValueY.Text = _monitEM.lastSample.Y
                                         LabelHFieldValueZ.Text = _monitEM.lastSample.Z
-                                        LabelMagneticFieldValueTotal.Text = _monitEM.lastSample.total
+                                        LabelMagneticFieldValueTotal.Text = _monitEM.lastSample.Total
                                     End If
                                 End If
                                 _monitEM.setCanal(Probe1, -1)
@@ -259,8 +259,8 @@ Partial Public Class Main
                                 LabelFieldValueX.Text = _monitEM.lastSample.X
                                 LabelFieldValueY.Text = _monitEM.lastSample.Y
                                 LabelFieldValueZ.Text = _monitEM.lastSample.Z
-                                LabelFieldValueTotal.Text = _monitEM.lastSample.total
-                                If _monitEM.workingMode = monitEM.mode.normal And _monitEM.MaxFastRMS And monitEMprobe.hasMaxFastFeature Then
+                                LabelFieldValueTotal.Text = _monitEM.lastSample.Total
+                                If _monitEM.workingMode = monitEM.mode.Normal And _monitEM.MaxFastRMS And monitEMprobe.hasMaxFastFeature Then
                                     LabelFieldValueTotalMAxFastRMS.Visible = True
                                     LabelFieldFastDescription.Visible = True
                                     LabelFieldValueTotalMAxFastRMS.Text = _monitEM.lastSample.Total_fast
@@ -269,9 +269,7 @@ Partial Public Class Main
                                     LabelFieldFastDescription.Visible = False
                                 End If
                                 ' The live view gets a point only when Total is a number.
-                                ' Double.MinValue marks a missing average or fast value. Total and
-                                ' total are the same member, because VB names are
-                                ' case-insensitive.
+                                ' Double.MinValue marks a missing average or fast value.
                                 If Not _formLiveView Is Nothing And Not Double.IsNaN(_monitEM.lastSample.Total) Then
 
                                     If Not Double.IsNaN(_monitEM.lastSample.Average) Then
@@ -418,14 +416,14 @@ Partial Public Class Main
                 ' After a download over Ethernet the working mode is set back to normal before the
                 ' info is read again.
                 If _monitEM.connectionType = communicatorClient.connectionType.Ethernet Then
-                    _monitEM.workingMode = monitEM.mode.normal
+                    _monitEM.workingMode = monitEM.mode.Normal
                 End If
                 _monitEM.getInfo()
                 fillInfoSystem()
             Case "downloadLog"
                 SaveLog()
                 If _monitEM.connectionType = communicatorClient.connectionType.Ethernet Then
-                    _monitEM.workingMode = monitEM.mode.normal
+                    _monitEM.workingMode = monitEM.mode.Normal
                 End If
                 _monitEM.getInfo()
                 fillInfoSystem()

@@ -219,7 +219,7 @@ Public Class MonitEMSample
         Set(value As Double)
 
             If Not Double.IsNaN(value) Then
-                _Total_fast = CDbl(value)
+                _Total_fast = value
             End If
 
         End Set
