@@ -178,7 +178,7 @@ Partial Public Class Main
 
     Private Sub updateControls()
         ' With MapEM on, the interval combos are replaced by fixed labels. The averaging label
-        ' never appears in mode 0. Turning MapEM off re-shows only T_MEMORY; T_WINDOWS depends on
+        ' never appears in normal mode. Turning MapEM off re-shows only T_MEMORY; T_WINDOWS depends on
         ' the mode case above.
         If CheckBoxMapEM.Checked Then
             LabelDataLogIntervalMapem.Visible = True
@@ -220,9 +220,9 @@ Partial Public Class Main
 
     Private Sub SERIAL_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) _
         Handles SERIAL.KeyPress, PROBE.KeyPress
-        ' If mode is not advanced, the serial is not editable
+        ' Outside administration mode the serial is not editable
         If Me.mode <> UI.administration Then
-            ' Handled = True drops the keystroke, so both fields are read-only outside mode 2.
+            ' Handled = True drops the keystroke, so both fields are read-only outside administration mode.
             e.Handled = True
         End If
     End Sub
