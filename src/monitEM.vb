@@ -602,8 +602,8 @@ Public Class monitEM
     Private dataFileCount As Integer
 
     Public Structure modelModem
-        Const PHP8 = "PH8"
-        Const PHP8_8 = "PH8-P"
+        Const PH8 = "PH8"
+        Const PH8_P = "PH8-P"
         Const TC63i = "TC63"
     End Structure
 
@@ -949,7 +949,7 @@ Public Class monitEM
                         complete += 1
                         ' PH8 modems skip step 8, so no transfer size is read. Their progress is
                         ' then shown as dots instead of a percentage.
-                        If model.Equals(modelModem.PHP8) Or model.Equals(modelModem.PHP8_8) Then
+                        If model.Equals(modelModem.PH8) Or model.Equals(modelModem.PH8_P) Then
                             complete += 1
                         End If
 
@@ -968,7 +968,7 @@ Public Class monitEM
                 Case 9
                     If log.Contains("AT^SISO=0" & vbCr & vbCr & vbLf & "OK") Then
                         My.Forms.Testcommunication.TextBoxLogCommunication.AppendText(My.Resources.DataConnectionAccepted & Environment.NewLine)
-                        If model.Equals(modelModem.PHP8) Or model.Equals(modelModem.PHP8_8) Then
+                        If model.Equals(modelModem.PH8) Or model.Equals(modelModem.PH8_P) Then
                             My.Forms.Testcommunication.TextBoxLogCommunication.AppendText(My.Resources.SendingDataSpace)
                         Else
                             My.Forms.Testcommunication.TextBoxLogCommunication.AppendText(My.Resources.SendingSpace & http_transmit_size.ToString & " Bytes ")
@@ -983,7 +983,7 @@ Public Class monitEM
                     If log.LastIndexOf("AT^SISW=0,") > lastPos Then
                         lastPos = log.LastIndexOf("AT^SISW=0,")
                         http_send_counter += 1
-                        If model.Equals(modelModem.PHP8) Or model.Equals(modelModem.PHP8_8) Then
+                        If model.Equals(modelModem.PH8) Or model.Equals(modelModem.PH8_P) Then
                             My.Forms.Testcommunication.TextBoxLogCommunication.AppendText(".")
                         Else
 
@@ -1013,7 +1013,7 @@ Public Class monitEM
                         complete = 99
                     End If
                     If log.Contains("AT^SISR=") Then
-                        If model.Equals(modelModem.PHP8) Or model.Equals(modelModem.PHP8_8) Then
+                        If model.Equals(modelModem.PH8) Or model.Equals(modelModem.PH8_P) Then
                             My.Forms.Testcommunication.TextBoxLogCommunication.AppendText(Environment.NewLine)
                         Else
                             ' The last three characters are the percentage shown before; they are
