@@ -156,9 +156,9 @@ Partial Public Class Main
                     NoneToolStripMenuItem.Visible = True
                 End If
 
-                ' For the WP50 probe, limitNone shows V/m and uT, limitWorker selects Workers and any
-                ' other value selects General. Both other cases show the second level in %E and
-                ' %H.
+                ' For the WP50 probe, limitNone shows V/m and uT, limitWorker selects Workers and
+                ' any other value selects General. Both other cases show the second level in %E
+                ' and %H.
                 If _monitEM.getLimit = monitEM.limitNone Then
                     NoneToolStripMenuItem.Checked = True
                     GeneralToolStripMenuItem.Checked = False

@@ -92,8 +92,8 @@ Partial Public Class Main
         Me.MinimumSize = Me.MaximumSize
         Me.Size = Me.MaximumSize
 
-        ' The normal case only hides the controls it lists. Anything shown by the other cases and not listed
-        ' there keeps its visibility.
+        ' The normal case only hides the controls it lists. Anything shown by the other cases
+        ' and not listed there keeps its visibility.
         Select Case mode
             Case UI.normal
                 Me.ToolsToolStripMenuItem.Visible = False
@@ -178,8 +178,8 @@ Partial Public Class Main
 
     Private Sub updateControls()
         ' With MapEM on, the interval combos are replaced by fixed labels. The averaging label
-        ' never appears in normal mode. Turning MapEM off re-shows only T_MEMORY; T_WINDOWS depends on
-        ' the mode case above.
+        ' never appears in normal mode. Turning MapEM off re-shows only T_MEMORY; T_WINDOWS
+        ' depends on the mode case above.
         If CheckBoxMapEM.Checked Then
             LabelDataLogIntervalMapem.Visible = True
             T_MEMORY.Visible = False
@@ -222,7 +222,8 @@ Partial Public Class Main
         Handles SERIAL.KeyPress, PROBE.KeyPress
         ' Outside administration mode the serial is not editable
         If Me.mode <> UI.administration Then
-            ' Handled = True drops the keystroke, so both fields are read-only outside administration mode.
+            ' Handled = True drops the keystroke, so both fields are read-only outside
+            ' administration mode.
             e.Handled = True
         End If
     End Sub

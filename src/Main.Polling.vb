@@ -129,7 +129,8 @@ Partial Public Class Main
             If _monitEM.supply <> monitEM.supplyType.supplyUSB And _monitEM.probeName <> "" And Not _monitEM.probeName.Contains("????") Then         ' is somehow connected
                 Application.DoEvents()
                 Dim getSample As monitEM.responseValue
-                ' The True sample variant is requested only for firmware above 1.11 in administration mode.
+                ' The True sample variant is requested only for firmware above 1.11 in
+                ' administration mode.
                 If _monitEM.firmwareNumerique > 1.11 And mode = UI.administration Then
                     getSample = _monitEM.getSample(True)
                 Else
@@ -192,8 +193,8 @@ Partial Public Class Main
                                 LowFrequencyLimitToolStripMenuItem.Visible = True
                                 LabelProbe1.Font = New Drawing.Font(LabelProbe1.Font.FontFamily, 12)
                                 LabelProbe2.Font = New Drawing.Font(LabelProbe2.Font.FontFamily, 12)
-                                ' A getLimit of limitNone shows absolute units. Any other value shows
-                                ' percent.
+                                ' A getLimit of limitNone shows absolute units. Any other value
+                                ' shows percent.
                                 If _monitEM.getLimit = monitEM.limitNone Then
                                     GroupBoxFieldDobleValue.Text = My.Resources.FieldIn & " V/m " & My.Resources._and & " uT"
                                 Else
@@ -230,8 +231,8 @@ Partial Public Class Main
                                 LabelEFieldValueZ.Text = _monitEM.lastSample.Z
                                 LabelElectricFieldValueTotal.Text = _monitEM.lastSample.Total
                                 _monitEM.setCanal(Probe2, -1)
-                                ' In administration mode the second channel only feeds TextBoxLog2, and the H
-                                ' labels keep their previous values.
+                                ' In administration mode the second channel only feeds
+                                ' TextBoxLog2, and the H labels keep their previous values.
                                 If mode = UI.administration Then
                                     If _monitEM.getSample(True) Then
                                         TextBoxLog2.Text = "X_mV: " & _monitEM.lastSample.X_mV & Environment.NewLine & "Y_mV: " & _monitEM.lastSample.Y_mV & Environment.NewLine & "Z_mV: " & _monitEM.lastSample.Z_mV & Environment.NewLine & Environment.NewLine
